@@ -1,0 +1,41 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmImpDiag
+    Inherits System.Windows.Forms.Form
+
+    'Das Formular überschreibt den Löschvorgang, um die Komponentenliste zu bereinigen.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Wird vom Windows Form-Designer benötigt.
+    Private components As System.ComponentModel.IContainer
+
+    'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich.
+    'Das Bearbeiten ist mit dem Windows Form-Designer möglich.  
+    'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmImpDiag))
+Me.SuspendLayout()
+'
+'frmImpDiag
+'
+Me.AutoScaleDimensions = New System.Drawing.SizeF(9.0!, 20.0!)
+Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+Me.ClientSize = New System.Drawing.Size(1024, 654)
+Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+Me.MaximizeBox = False
+Me.MinimizeBox = False
+Me.Name = "frmImpDiag"
+Me.Text = "Impact Network Diagram"
+Me.ResumeLayout(False)
+
+End Sub
+End Class
