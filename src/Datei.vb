@@ -1744,4 +1744,8 @@ Abbruch:
 
     End Sub
 
+    Sub ScwLaden(ByRef ScwName As Object)
+    End Sub
+    Sub DzlLaden(ByRef DzlName As Object)
+    End Sub
 End Module

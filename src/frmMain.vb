@@ -262,7 +262,7 @@ Err_Handler_Cl:
         optSmartSelection = True
 
         '     ermittele aktuelle bildschirmauflösung
-        Dpi = Me.DeviceDpi
+        Dpi = Me.CreateGraphics().DpiX
 
         ' ZusColor covers descriptors 1 to 199 and attributes 1 to 9, and every entry starts as
         ' white.

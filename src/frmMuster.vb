@@ -1,0 +1,9 @@
+Friend Class frmMuster
+
+    Public Sub New()
+        InitializeComponent()
+        Me.MdiParent = frmMain
+        frmMain.Show()
+    End Sub
+
+End Class

@@ -1,0 +1,9 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
+Partial Class frmOptEnsStat
+    Inherits System.Windows.Forms.Form
+
+    Private components As System.ComponentModel.IContainer
+
+    Private Sub InitializeComponent()
+    End Sub
+End Class

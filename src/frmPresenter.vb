@@ -1,0 +1,9 @@
+Friend Class frmPresenter
+
+    Public Sub New()
+        InitializeComponent()
+        Me.MdiParent = frmMain
+        frmMain.Show()
+    End Sub
+
+End Class
