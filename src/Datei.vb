@@ -1744,8 +1744,213 @@ Abbruch:
 
     End Sub
 
+    ''' <summary>
+    ''' Reads a project file as ScwSpeichern writes it. The pseudo-descriptors with one empty state
+    ''' after the real descriptors are the indexes, and their columns in the matrix rows are ZusAss.
+    ''' </summary>
     Sub ScwLaden(ByRef ScwName As Object)
+        Dim c, hi, i, k, index, handle As Integer
+        Dim zeile As String
+        Dim Werte() As String
+
+        On Error GoTo Abbruch
+
+        If frmEdit.Visible Then
+            frmEdit.Close()
+        End If
+
+        handle = FreeFile()
+        FileOpen(handle, ScwName, OpenMode.Input)
+        If LineInput(handle) <> "$ ScenarioWizard 4.0" Then
+            MsgBox(Signaturfehler, MsgBoxStyle.Exclamation)
+            GoTo Abbruch
+        End If
+        zeile = LineInput(handle)
+        c = NamenLaden(handle)
+        DesZahl = c
+        For i = c To 1 Step -1
+            If ZusZahl(i) = 1 And ZusName(i, 1) = "" Then DesZahl = i - 1 Else Exit For
+        Next i
+        AssCount = c - DesZahl
+        FlagIndex = AssCount > 0
+        Array.Clear(ZusAss, 0, ZusAss.Length)
+        Array.Clear(AssTexte, 0, AssTexte.Length)
+        For k = 1 To AssCount
+            AssName(k) = DesName(DesZahl + k)
+            AssNameK(k) = DesNameK(DesZahl + k)
+        Next k
+        Dimensionieren()
+        CIMDateiName = zeile
+
+        For c = 1 To DesZahl
+            For hi = 1 To ZusZahl(c)
+                ZusColor(c, hi) = LineInput(handle)
+            Next hi
+        Next c
+        ' The white lines of the indexes and the two "#" lines.
+        For k = 1 To AssCount + 2
+            LineInput(handle)
+        Next k
+
+        ' CIMax, NumberFlag and Diag as CIMLaden sets them.
+        CIMax = 0
+        Diag = 0
+        For c = 1 To DesZahl
+            For hi = 1 To ZusZahl(c)
+                Werte = Split(LineInput(handle), ",")
+                index = 0
+                For i = 1 To DesZahl
+                    For k = 1 To ZusZahl(i)
+                        CIM(c, hi, i, k) = CInt(Werte(index))
+                        index = index + 1
+                        If Math.Abs(CIM(c, hi, i, k)) > 3 And CIM(c, hi, i, k) <> Code99 Then NumberFlag = 0
+                        If Math.Abs(CIM(c, hi, i, k)) > CIMax And CIM(c, hi, i, k) <> Code99 Then CIMax = Math.Abs(CIM(c, hi, i, k))
+                        If c = i And CIM(c, hi, i, k) <> 0 Then Diag = 1
+                    Next k
+                Next i
+                For k = 1 To AssCount
+                    ZusAss(k, c, hi) = CInt(Werte(index + k - 1))
+                Next k
+            Next hi
+        Next c
+        ' The zero rows of the indexes and the "#" line.
+        For k = 1 To AssCount + 1
+            LineInput(handle)
+        Next k
+
+        Texte(0, 0) = TextLaden(handle)
+        For c = 1 To DesZahl
+            Texte(c, 0) = TextLaden(handle)
+        Next c
+        For k = 1 To AssCount
+            AssTexte(0, k) = TextLaden(handle)
+        Next k
+        For c = 1 To DesZahl
+            For hi = 1 To DesZahl
+                Texte(c, hi) = TextLaden(handle)
+            Next hi
+            For k = 1 To AssCount
+                AssTexte(c, k) = TextLaden(handle)
+            Next k
+        Next c
+        FileClose(handle)
+
+        ' The comments menu is enabled only if some text is non-empty.
+        EssayFlag = False
+        For c = 0 To DesZahl
+            For hi = 0 To DesZahl
+                If Texte(c, hi) <> "" Then EssayFlag = True
+            Next hi
+            For k = 0 To AssCount
+                If AssTexte(c, k) <> "" Then EssayFlag = True
+            Next k
+        Next c
+        frmMain.mnuKommentareZeigen.Enabled = EssayFlag
+
+        CIMFlag = True
+        DZLOpen = True
+        CimMod = False
+        DzlMod = False
+        Exit Sub
+
+Abbruch:
+        FileClose(handle)
+        MsgBox(Ladefehler, MsgBoxStyle.Exclamation)
+        CIMFlag = False
     End Sub
+
+    ''' <summary>
+    ''' Reads a descriptor list as DzlSpeichern writes it. The matrix and the comments start empty.
+    ''' </summary>
     Sub DzlLaden(ByRef DzlName As Object)
+        Dim handle As Integer
+
+        On Error GoTo Abbruch
+
+        handle = FreeFile()
+        FileOpen(handle, DzlName, OpenMode.Input)
+        If LineInput(handle) <> "$ ScenarioWizard 1.0" Then
+            MsgBox(Signaturfehler, MsgBoxStyle.Exclamation)
+            GoTo Abbruch
+        End If
+        LineInput(handle)
+        DesZahl = NamenLaden(handle)
+        FileClose(handle)
+        Dimensionieren()
+        DZLOpen = True
+        CIMFlag = False
+        DzlMod = False
+        Exit Sub
+
+Abbruch:
+        FileClose(handle)
+        MsgBox(Ladefehler, MsgBoxStyle.Exclamation)
     End Sub
+
+    ''' <summary>
+    ''' ZusZahlM for the loaded descriptors, and CIM and Texte re-created empty in their sizes.
+    ''' </summary>
+    Sub Dimensionieren()
+        Dim c As Integer
+
+        ZusZahlM = 0
+        For c = 1 To DesZahl
+            If ZusZahl(c) > ZusZahlM Then ZusZahlM = ZusZahl(c)
+        Next c
+        ReDim CIM(DesZahl, ZusZahlM, DesZahl, ZusZahlM)
+        ReDim Texte(DesZahl, DesZahl)
+    End Sub
+
+    ''' <summary>
+    ''' Reads the long-name block up to "#" ("&amp;" lines open a descriptor, " -" lines hold its
+    ''' states), the short-name block up to "#" and the "#" after it. Lines are read whole, since
+    ''' a name can be a single space. Returns the number of descriptors read.
+    ''' </summary>
+    Function NamenLaden(ByVal handle As Integer) As Integer
+        Dim c, hi As Integer
+        Dim zeile As String
+
+        zeile = LineInput(handle)
+        While zeile <> "#"
+            If Microsoft.VisualBasic.Left$(zeile, 1) = "&" Then
+                c = c + 1
+                DesName(c) = Mid$(zeile, 2)
+                ZusZahl(c) = 0
+            Else
+                ZusZahl(c) = ZusZahl(c) + 1
+                ZusName(c, ZusZahl(c)) = Mid$(zeile, 3)
+            End If
+            zeile = LineInput(handle)
+        End While
+        c = 0
+        zeile = LineInput(handle)
+        While zeile <> "#"
+            If Microsoft.VisualBasic.Left$(zeile, 1) = "&" Then
+                c = c + 1
+                DesNameK(c) = Mid$(zeile, 2)
+                hi = 0
+            Else
+                hi = hi + 1
+                ZusNameK(c, hi) = Mid$(zeile, 2)
+            End If
+            zeile = LineInput(handle)
+        End While
+        LineInput(handle)
+        Return c
+    End Function
+
+    ''' <summary>
+    ''' Skips a "#" label line and returns the quoted text after it, which may run over several
+    ''' lines.
+    ''' </summary>
+    Function TextLaden(ByVal handle As Integer) As String
+        Dim zeile As String
+
+        LineInput(handle)
+        zeile = LineInput(handle)
+        While Len(zeile) < 2 Or Microsoft.VisualBasic.Right$(zeile, 1) <> Chr(34)
+            zeile = zeile & vbCrLf & LineInput(handle)
+        End While
+        Return Mid$(zeile, 2, Len(zeile) - 2)
+    End Function
 End Module

@@ -139,9 +139,8 @@ Err_Handler_ClL:
             mnuKonsStat.Enabled = False
             mnuPresentation.Enabled = False
         End If
-        ' EnsFilePath becomes the folder of the chosen file. A name without a backslash makes
-        ' Substring raise, which ends in the load-error message.
-        Temp% = dlgFileOpen.FileName.LastIndexOf("\")
+        ' EnsFilePath becomes the folder of the chosen file, up to its last "\" or "/".
+        Temp% = dlgFileOpen.FileName.LastIndexOfAny({"\"c, "/"c})
         EnsFilePath = dlgFileOpen.FileName.Substring(0, Temp%)
         Exit Sub
 
@@ -1184,7 +1183,7 @@ Err_Handler_Imp:
             mnuPresentation.Enabled = True
 
         End If
-        Temp% = dlgFileOpen.FileName.LastIndexOf("\")
+        Temp% = dlgFileOpen.FileName.LastIndexOfAny({"\"c, "/"c})
         EnsFilePath$ = dlgFileOpen.FileName.Substring(0, Temp%)
         Exit Sub
 Err_Handler_SL:

@@ -1,0 +1,35 @@
+Public Class DateiTests
+
+    <Fact>
+    Public Sub ProjektLadenUndSpeichernGibtDieselbeDatei()
+        LadeBeispiel()
+        Dim Ziel As String = Path.GetTempFileName()
+        ScwSpeichern(Ziel)
+        Assert.Equal(File.ReadAllBytes(Beispiel), File.ReadAllBytes(Ziel))
+        Assert.Equal(4, DesZahl)
+        Assert.Equal(1, AssCount)
+        Assert.True(CIMFlag And DZLOpen And FlagIndex And EssayFlag)
+    End Sub
+
+    <Fact>
+    Public Sub FalscheSignaturMeldetUndLaedtNichts()
+        LadeBeispiel()
+        Dim Falsch As String = Path.GetTempFileName()
+        File.WriteAllLines(Falsch, {"$ ScenarioWizard 1.0", "x"})
+        Dim Texte = Meldungen(Sub() ScwLaden(Falsch))
+        Assert.Contains(Signaturfehler, Texte)
+        Assert.False(CIMFlag)
+        Assert.Equal(4, DesZahl)
+    End Sub
+
+    <Fact>
+    Public Sub SkriptLaedtRechnetUndSpeichertDieLoesungsliste()
+        Dim Liste As String = Path.GetTempFileName()
+        Starte("lang en", "strt 0", "scwl " & Beispiel, "icmx 0", "run0", "slsv " & Liste)
+        Dim Zeilen = File.ReadAllLines(Liste)
+        Assert.Equal("3", Zeilen(2).Trim())
+        Dim Szenarien = Zeilen.Skip(4).Select(Function(Z) Z.Split(","c)(0)).ToList()
+        Assert.Equal({""" 1 1 1 1""", """ 2 2 2 2""", """ 3 2 2 2"""}.OrderBy(Function(X) X), Szenarien.OrderBy(Function(X) X))
+    End Sub
+
+End Class

@@ -1,0 +1,70 @@
+Imports System.Reflection
+
+''' <summary>
+''' Starts the program once per test run as its own Sub Main would (frmMain's defaults and the
+''' start script with "lang en" and "strt 0"), and closes the message boxes a test provokes.
+''' </summary>
+Module Programm
+
+    Public ReadOnly Property Beispiel As String
+        Get
+            Return Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../examples/example.scw"))
+        End Get
+    End Property
+
+    Public ReadOnly Property Haupt As frmMain
+        Get
+            Return Global.ScenarioWizard.My.MyProject.Forms.frmMain
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Shows frmMain, whose Shown handler sets the defaults and runs the script.
+    ''' </summary>
+    Public Sub Starte(ParamArray Zeilen() As String)
+        Dim Script As String = Path.GetTempFileName()
+        File.WriteAllLines(Script, If(Zeilen.Length > 0, Zeilen, {"lang en", "strt 0"}))
+        MacroPath = Script
+        ExitCom = False
+        If Not Haupt.Visible Then
+            Haupt.Show()
+            Application.DoEvents()
+        Else
+            Haupt.Macro()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Started program with the example project loaded by ScwLaden.
+    ''' </summary>
+    Public Sub LadeBeispiel()
+        If Sprache = 0 Then Starte()
+        ScwLaden(Beispiel)
+    End Sub
+
+    ''' <summary>
+    ''' Runs Aktion while a timer closes every message box it opens; returns their texts.
+    ''' </summary>
+    Public Function Meldungen(Aktion As Action) As List(Of String)
+        Dim Texte As New List(Of String)
+        Dim Uhr As New Timer With {.Interval = 50}
+        AddHandler Uhr.Tick, Sub()
+                                 For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                     If F.GetType().Name.Contains("MessageBox") Then
+                                         For Each Feld In F.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic)
+                                             If Feld.FieldType Is GetType(String) AndAlso Feld.GetValue(F) IsNot Nothing Then Texte.Add(Feld.GetValue(F))
+                                         Next
+                                         F.Close()
+                                     End If
+                                 Next
+                             End Sub
+        Uhr.Start()
+        Try
+            Aktion()
+        Finally
+            Uhr.Stop()
+        End Try
+        Return Texte
+    End Function
+
+End Module
