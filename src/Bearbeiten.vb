@@ -263,6 +263,18 @@ Module Bearbeiten
     End Sub
 
     ''' <summary>
+    ''' Reads a matrix cell as GenCI writes it: a number, "X" for Code99, or a run of "+" or "-"
+    ''' signs (NumberFlag 1). An empty cell is 0.
+    ''' </summary>
+    Public Function Zellwert(ByVal Wert As Object) As Integer
+        Dim T As String = Trim(CStr(If(Wert, "")))
+        If UCase(T) = "X" Then Return Code99
+        If T <> "" And T.Trim("+"c) = "" Then Return Len(T)
+        If T <> "" And T.Trim("-"c) = "" Then Return -Len(T)
+        Return Val(T)
+    End Function
+
+    ''' <summary>
     ''' Prints the multi-state matrix into the rectangle x1, y1 to x2, y2 of g. It works on copies
     ''' (Code1, ZusAnz1 and the name arrays ending in 1), so hiding empty columns leaves CIM, ErgDat
     ''' and the name lists untouched. The copies hold at most 9 states per descriptor.

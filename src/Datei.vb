@@ -85,47 +85,8 @@ Module Datei
             End If
 
             ' These rewrites run after Diag, CIMax and NumberFlag are set, so those reflect the
-            ' file's values. Only CIM(c,2,hi,2) survives from the file. Example for OptDesTyp3
-            ' with value 2: (2,1) = -2, (1,2) = -2, (1,1) = 2. Indexes 1 and 2 are written for
-            ' every descriptor pair whatever ZusZahl says.
-            If OptDesTyp2 Then
-                For c = 1 To DesZahl
-                    For hi = 1 To DesZahl
-                        CIM(c, 2, hi, 1) = -CIM(c, 2, hi, 2)
-                        CIM(c, 1, hi, 1) = 0
-                        CIM(c, 1, hi, 2) = 0
-                    Next hi
-                Next c
-            End If
-
-            If OptDesTyp3 Then
-                For c = 1 To DesZahl
-                    For hi = 1 To DesZahl
-                        CIM(c, 2, hi, 1) = -CIM(c, 2, hi, 2)
-                        CIM(c, 1, hi, 2) = -CIM(c, 2, hi, 2)
-                        CIM(c, 1, hi, 1) = CIM(c, 2, hi, 2)
-                    Next hi
-                Next c
-            End If
-
-            ' Only CIM(c,3,hi,3) = v is kept: (1,1) = v, (1,3) = (3,1) = -v, and every cell
-            ' involving state 2 is zero. Diagonal blocks c = hi are rewritten as well.
-            If OptDesTyp4 Then
-                For c = 1 To DesZahl
-                    For hi = 1 To DesZahl
-                        CIM(c, 1, hi, 1) = CIM(c, 3, hi, 3)
-                        CIM(c, 1, hi, 2) = 0
-                        CIM(c, 1, hi, 3) = -CIM(c, 3, hi, 3)
-
-                        CIM(c, 2, hi, 1) = 0
-                        CIM(c, 2, hi, 2) = 0
-                        CIM(c, 2, hi, 3) = 0
-
-                        CIM(c, 3, hi, 1) = -CIM(c, 3, hi, 3)
-                        CIM(c, 3, hi, 2) = 0
-                    Next hi
-                Next c
-            End If
+            ' file's values.
+            BinErweitern()
 
             FileClose(i)
 
@@ -188,6 +149,55 @@ Abbruch:
         FileClose(i)
         MsgBox(Ladefehler, MsgBoxStyle.Exclamation)
         CIMFlag = False
+    End Sub
+    ''' <summary>
+    ''' Fills the cells of the binary descriptor types (OptDesTyp2 to 4) from the one cell per
+    ''' descriptor pair that holds the judgment.
+    ''' </summary>
+    Sub BinErweitern()
+        Dim c, hi As Integer
+
+        ' Only CIM(c,2,hi,2) counts. Example for OptDesTyp3 with value 2: (2,1) = -2,
+        ' (1,2) = -2, (1,1) = 2. Indexes 1 and 2 are written for every descriptor pair
+        ' whatever ZusZahl says.
+        If OptDesTyp2 Then
+            For c = 1 To DesZahl
+                For hi = 1 To DesZahl
+                    CIM(c, 2, hi, 1) = -CIM(c, 2, hi, 2)
+                    CIM(c, 1, hi, 1) = 0
+                    CIM(c, 1, hi, 2) = 0
+                Next hi
+            Next c
+        End If
+
+        If OptDesTyp3 Then
+            For c = 1 To DesZahl
+                For hi = 1 To DesZahl
+                    CIM(c, 2, hi, 1) = -CIM(c, 2, hi, 2)
+                    CIM(c, 1, hi, 2) = -CIM(c, 2, hi, 2)
+                    CIM(c, 1, hi, 1) = CIM(c, 2, hi, 2)
+                Next hi
+            Next c
+        End If
+
+        ' Only CIM(c,3,hi,3) = v is kept: (1,1) = v, (1,3) = (3,1) = -v, and every cell
+        ' involving state 2 is zero. Diagonal blocks c = hi are rewritten as well.
+        If OptDesTyp4 Then
+            For c = 1 To DesZahl
+                For hi = 1 To DesZahl
+                    CIM(c, 1, hi, 1) = CIM(c, 3, hi, 3)
+                    CIM(c, 1, hi, 2) = 0
+                    CIM(c, 1, hi, 3) = -CIM(c, 3, hi, 3)
+
+                    CIM(c, 2, hi, 1) = 0
+                    CIM(c, 2, hi, 2) = 0
+                    CIM(c, 2, hi, 3) = 0
+
+                    CIM(c, 3, hi, 1) = -CIM(c, 3, hi, 3)
+                    CIM(c, 3, hi, 2) = 0
+                Next hi
+            Next c
+        End If
     End Sub
     ''' <summary>
     ''' Writes the layout CIMLaden reads: a signature line, the file name as title, a line with the

@@ -35,11 +35,10 @@ Module Programm
     End Sub
 
     ''' <summary>
-    ''' Started program with the example project loaded by ScwLaden.
+    ''' The example project loaded by the start script's scwl, which also enables the menus.
     ''' </summary>
     Public Sub LadeBeispiel()
-        If Sprache = 0 Then Starte()
-        ScwLaden(Beispiel)
+        Starte("lang en", "strt 0", "scwl " & Beispiel)
     End Sub
 
     ''' <summary>

@@ -1,0 +1,77 @@
+Public Class EditTests
+
+    Private Function Zelle(Zeile As Integer, Spalte As Integer) As DataGridViewCell
+        Return Global.ScenarioWizard.My.MyProject.Forms.frmEdit.grdEdit(Spalte, Zeile)
+    End Function
+
+    ''' <summary>
+    ''' Grid of the example: row 4 is Economy/Stagnation, columns 5 and 6 are Price High and Low.
+    ''' </summary>
+    <Fact>
+    Public Sub UebernehmenSchreibtDieZelleInCIM()
+        LadeBeispiel()
+        NumberFlag = 0
+        Haupt.mnuCiBearbeiten.PerformClick()
+        Assert.False(Haupt.mnuDatei.Enabled)
+        Zelle(4, 5).Value = "2"
+        Global.ScenarioWizard.My.MyProject.Forms.frmEdit.cmdEnde.PerformClick()
+        Assert.Equal(2, CIM(1, 2, 2, 1))
+        Assert.Equal(-1, CIM(1, 3, 2, 1))
+        Assert.Equal(2, CIM(2, 1, 3, 1))
+        Assert.True(CimMod And Haupt.mnuDatei.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub ZeichenUndXWerdenGelesen()
+        LadeBeispiel()
+        NumberFlag = 1
+        Haupt.mnuCiBearbeiten.PerformClick()
+        Assert.Equal("-", Zelle(3, 6).Value)
+        Zelle(4, 5).Value = "--"
+        Zelle(4, 6).Value = "X"
+        Zelle(5, 5).Value = "+++"
+        Global.ScenarioWizard.My.MyProject.Forms.frmEdit.cmdEnde.PerformClick()
+        NumberFlag = 0
+        Assert.Equal(-2, CIM(1, 2, 2, 1))
+        Assert.Equal(Code99, CIM(1, 2, 2, 2))
+        Assert.Equal(3, CIM(1, 3, 2, 1))
+        Assert.Equal(-1, CIM(1, 1, 2, 2))
+    End Sub
+
+    <Fact>
+    Public Sub VerwerfenLaesstCIMUnveraendert()
+        LadeBeispiel()
+        NumberFlag = 0
+        Haupt.mnuCiBearbeiten.PerformClick()
+        Dim Editor = Global.ScenarioWizard.My.MyProject.Forms.frmEdit
+        Zelle(4, 5).Value = "3"
+        Editor.Close()
+        Assert.True(Editor.Visible)
+        Global.ScenarioWizard.My.MyProject.Forms.frmJaNein.cmdJa.PerformClick()
+        Assert.False(Editor.Visible)
+        Assert.Equal(0, CIM(1, 2, 2, 1))
+        Assert.False(CimMod)
+    End Sub
+
+    <Fact>
+    Public Sub DruckseiteZeichnetDieMatrix()
+        LadeBeispiel()
+        Haupt.mnuCiBearbeiten.PerformClick()
+        Dim Editor = Global.ScenarioWizard.My.MyProject.Forms.frmEdit
+        Using Bild As New Bitmap(850, 1100), G = Graphics.FromImage(Bild)
+            G.Clear(Color.White)
+            Dim Seite As New Printing.PrintPageEventArgs(G, New Rectangle(50, 50, 750, 1000), New Rectangle(0, 0, 850, 1100), Nothing)
+            Editor.GetType().GetMethod("DruckDokument_PrintPage", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Editor, {Editor.DruckDokument, Seite})
+            Dim Gezeichnet As Integer = 0
+            For X = 0 To Bild.Width - 1 Step 2
+                For Y = 0 To Bild.Height - 1 Step 2
+                    If Bild.GetPixel(X, Y).GetBrightness() < 0.5 Then Gezeichnet += 1
+                Next
+            Next
+            Assert.True(Gezeichnet > 100)
+        End Using
+        CimOpen = False
+        Editor.Close()
+    End Sub
+
+End Class
