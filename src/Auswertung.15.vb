@@ -225,7 +225,7 @@ Partial Module Auswertung
                             End If
                             For j = 1 To DesZahl
                                 Flg3 = CIM(j, Wahl(j), i1, Wahl(i1))
-                                If Flg3 > 0 Then str = str & "<li>" & HtmlText(DesName(j)) & ": " & HtmlText(ZusName(j, Wahl(j))) & " (weight " & Str(Flg3) & ") </li>"
+                                If Flg3 > 0 Then str = str & "<li>" & HtmlText(DesName(j)) & ": " & HtmlText(ZusName(j, Wahl(j))) & " (weight " & Conversion.Str(Flg3) & ") </li>"
                             Next j
                             str = str & "</ul>"
                         End If
@@ -250,7 +250,7 @@ Partial Module Auswertung
                             End If
                             For j = 1 To DesZahl
                                 Flg3 = CIM(j, Wahl(j), i1, Wahl(i1))
-                                If Flg3 < 0 Then str = str & "<li>" & HtmlText(DesName(j)) & ": " & HtmlText(ZusName(j, Wahl(j))) & " (weight " & Str(Flg3) & ")</li>"
+                                If Flg3 < 0 Then str = str & "<li>" & HtmlText(DesName(j)) & ": " & HtmlText(ZusName(j, Wahl(j))) & " (weight " & Conversion.Str(Flg3) & ")</li>"
                             Next j
                             str = str & "</ul>"
                         End If
@@ -266,7 +266,7 @@ Partial Module Auswertung
                             Knz = ""
                         End If
                         'tiefergehende Kommentierung
-                        str = str & "In summary, the assumption shows the impact score of " & Knz & Str(x) & ". "
+                        str = str & "In summary, the assumption shows the impact score of " & Knz & Conversion.Str(x) & ". "
                         If x > 0 Then
                             str = str & "Therefore, the arguments in favour of this assumption are predominant. "
                         End If
@@ -277,7 +277,7 @@ Partial Module Auswertung
                             B_Diag(0) = x
                             TabDiag(0)
                             str = str & "<br><br><br>" & T_Diag
-                            str = str & "<b>Fig." & Str(Fignr) & ":</b> Influences on the scenario element '" & HtmlText(DesName(i1)) & ": " & HtmlText(ZusName(i1, Wahl(i1))) & "'.<br><br><br>"
+                            str = str & "<b>Fig." & Conversion.Str(Fignr) & ":</b> Influences on the scenario element '" & HtmlText(DesName(i1)) & ": " & HtmlText(ZusName(i1, Wahl(i1))) & "'.<br><br><br>"
                         End If
                         If ZusZahl(i1) = 2 Then
                             str = str & "The alternative assumption of the descriptor isn't able to produce a better balance of pros and cons, as revealed by the following consideration:<br>"
@@ -304,7 +304,7 @@ Partial Module Auswertung
                                 End If
                                 For j = 1 To DesZahl
                                     Flg3 = CIM(j, Wahl(j), i1, i2)
-                                    If Flg3 > 0 Then str = str & "<li>" & HtmlText(DesName(j)) & ": " & HtmlText(ZusName(j, Wahl(j))) & " (weight " & Str(Flg3) & ")</li>"
+                                    If Flg3 > 0 Then str = str & "<li>" & HtmlText(DesName(j)) & ": " & HtmlText(ZusName(j, Wahl(j))) & " (weight " & Conversion.Str(Flg3) & ")</li>"
                                 Next j
                                 If k > 0 Then str = str & "</ul>"
                                 k = 0
@@ -325,7 +325,7 @@ Partial Module Auswertung
                                             If Flg3 = Code99 Then
                                                 klr = " (block)"
                                             Else
-                                                klr = " (weight " & Str(Flg3) & ")"
+                                                klr = " (weight " & Conversion.Str(Flg3) & ")"
                                             End If
                                             str = str & "<li>" & HtmlText(DesName(j)) & ": " & HtmlText(ZusName(j, Wahl(j))) & klr & "</li>"
                                         End If
@@ -337,7 +337,7 @@ Partial Module Auswertung
                                 If x < Code99 + 1000000 Then
                                     klr = "contains a block"
                                 Else
-                                    klr = "amount to " & Trim(Str(x))
+                                    klr = "amount to " & Trim(Conversion.Str(x))
                                 End If
                                 str = str & "<u>Conclusion:</u> The balance of pros and cons of this assumption " & klr & ". This result is not better than the balance of the selected assumption '" & HtmlText(ZusName(i1, Wahl(i1))) & "'. "
                                 ' k is the index of the last alternative. If the selected variant
@@ -410,7 +410,7 @@ Partial Module Auswertung
                     End If
                     For i2 = 1 To DesZahl
                         Flg3 = CIM(i2, Wahl(i2), IKL(p), Wahl(IKL(p)))
-                        If Flg3 > 0 Then str = str & "<li>" & HtmlText(DesName(i2)) & ": " & HtmlText(ZusName(i2, Wahl(i2))) & " (weight " & Str(Flg3) & ")</li>"
+                        If Flg3 > 0 Then str = str & "<li>" & HtmlText(DesName(i2)) & ": " & HtmlText(ZusName(i2, Wahl(i2))) & " (weight " & Conversion.Str(Flg3) & ")</li>"
                     Next i2
                     str = str & "</ul>"
                 End If
@@ -439,7 +439,7 @@ Partial Module Auswertung
                             If Flg3 = Code99 Then
                                 klr = " (block)"
                             Else
-                                klr = " (weight " & Str(Flg3) & ")"
+                                klr = " (weight " & Conversion.Str(Flg3) & ")"
                             End If
                             str = str & "<li>" & HtmlText(DesName(i2)) & ": " & HtmlText(ZusName(i2, Wahl(i2))) & klr & "</li>"
                         End If
@@ -466,7 +466,7 @@ Partial Module Auswertung
                 If x < Code99 + 1000000 Then
                     str = str & "In summary, the assumption is subject to a block. "
                 Else
-                    str = str & "In summary, the assumption shows the impact score " & Knz & Str(x) & ". "
+                    str = str & "In summary, the assumption shows the impact score " & Knz & Conversion.Str(x) & ". "
                 End If
                 If x < 0 Then str = str & "So, the arguments contradicting this assumption are predominant."
                 str = str & "<br><br><br>"
@@ -476,7 +476,7 @@ Partial Module Auswertung
                     B_Diag(0) = x
                     TabDiag(0)
                     str = str & T_Diag
-                    str = str & "<b>Fig." & Str(Fignr) & ":</b> Influences on the scenario element '" & HtmlText(DesName(IKL(p))) & ": " & HtmlText(ZusName(IKL(p), Wahl(IKL(p)))) & "'.<br><br><br>"
+                    str = str & "<b>Fig." & Conversion.Str(Fignr) & ":</b> Influences on the scenario element '" & HtmlText(DesName(IKL(p))) & ": " & HtmlText(ZusName(IKL(p), Wahl(IKL(p)))) & "'.<br><br><br>"
                 End If
                 str = str & "The balance of pro-s and con-s of the alternative assumption '" & HtmlText(ZusName(IKL(p), FKZ2(p)))
                 If x > 0 Then
@@ -498,7 +498,7 @@ Partial Module Auswertung
                     End If
                     For i2 = 1 To DesZahl
                         Flg3 = CIM(i2, Wahl(i2), IKL(p), FKZ2(p))
-                        If Flg3 > 0 Then str = str & "<li>" & HtmlText(DesName(i2)) & ": " & HtmlText(ZusName(i2, Wahl(i2))) & " (weight " & Str(Flg3) & ")</li>"
+                        If Flg3 > 0 Then str = str & "<li>" & HtmlText(DesName(i2)) & ": " & HtmlText(ZusName(i2, Wahl(i2))) & " (weight " & Conversion.Str(Flg3) & ")</li>"
                     Next i2
                     str = str & "</ul>"
                 End If
@@ -516,7 +516,7 @@ Partial Module Auswertung
                     End If
                     For i2 = 1 To DesZahl
                         Flg3 = CIM(i2, Wahl(i2), IKL(p), FKZ2(p))
-                        If Flg3 < 0 Then str = str & "<li>" & HtmlText(DesName(i2)) & ": " & HtmlText(ZusName(i2, Wahl(i2))) & " (weight " & Str(Flg3) & ")</li>"
+                        If Flg3 < 0 Then str = str & "<li>" & HtmlText(DesName(i2)) & ": " & HtmlText(ZusName(i2, Wahl(i2))) & " (weight " & Conversion.Str(Flg3) & ")</li>"
                     Next i2
                     str = str & "</ul>"
                 End If
@@ -526,7 +526,7 @@ Partial Module Auswertung
                 Else
                     Knz = ""
                 End If
-                str = str & "The impact score of the alternative assumption amounts to " & Knz & Str(n) & ". This makes the alternative assumption more plausible than the scenario assumption '" & HtmlText(ZusName(IKL(p), Wahl(IKL(p)))) & "'. This scenario assumption is inconsistent, therefore.<br>"
+                str = str & "The impact score of the alternative assumption amounts to " & Knz & Conversion.Str(n) & ". This makes the alternative assumption more plausible than the scenario assumption '" & HtmlText(ZusName(IKL(p), Wahl(IKL(p)))) & "'. This scenario assumption is inconsistent, therefore.<br>"
                 str = str & "<br>"
             End If
         Next i1
@@ -568,7 +568,7 @@ Partial Module Auswertung
             ' on) and descriptors free from influence. This filter is repeated in the weak-support
             ' lists below.
             If ZusZahl(IRang(i1)) > 1 And (ZWahl(IRang(i1)) = 0 Or ForceFlag = False) And FKZ3(IRang(i1)) = False Then
-                Knz = Str(ITR(i1))
+                Knz = Conversion.Str(ITR(i1))
                 ' The block markers set when ITR was clamped are shown as symbols, not numbers.
                 If ITR(i1) = Code99 Then Knz = "X"
                 If ITR(i1) = -Code99 Then Knz = "-"
