@@ -1696,45 +1696,46 @@ Abbruch:
 
         Length = frm.Width
         Height = frm.Height
+        ' The header and the pixels are written as bytes (FilePut in Binary mode), top row first.
         ' -4 * Int(-3 * Length / 4) is 3 * Length rounded up to a multiple of 4, because Int
         ' rounds toward minus infinity. The total is 54 plus that times Height.
         Bug = 54 - 4 * Height * Int(-3 * Length / 4)
         handle = FreeFile()
-        FileOpen(handle, "Grafics.bmp", OpenMode.Output)
-        Print(handle, "BM")
-        Print(handle, Bug)
+        FileOpen(handle, "Grafics.bmp", OpenMode.Binary)
+        FilePut(handle, "BM")
+        FilePut(handle, Bug)
         Bug = 0
-        Print(handle, Bug)
+        FilePut(handle, Bug)
         Bug = 54
-        Print(handle, Bug)
+        FilePut(handle, Bug)
         Bug = 40
-        Print(handle, Bug)
-        Print(handle, Length)
-        Print(handle, -Height)
+        FilePut(handle, Bug)
+        FilePut(handle, Length)
+        FilePut(handle, -Height)
         Bug2 = 1
-        Print(handle, Bug2)
+        FilePut(handle, Bug2)
         Bug2 = 24
-        Print(handle, Bug2)
+        FilePut(handle, Bug2)
         Bug = 0
-        Print(handle, Bug)
-        Print(handle, Bug)
-        Print(handle, Bug)
-        Print(handle, Bug)
-        Print(handle, Bug)
-        Print(handle, Bug)
+        FilePut(handle, Bug)
+        FilePut(handle, Bug)
+        FilePut(handle, Bug)
+        FilePut(handle, Bug)
+        FilePut(handle, Bug)
+        FilePut(handle, Bug)
         ' Fill count per row: a width of 10 gives 32 - 30 = 2.
         Bug = -4 * Int(-3 * Length / 4) - 3 * Length
         For y = 0 To Height - 1
-            For x = 1 To Length
+            For x = 0 To Length - 1
                 Dim c As Color
                 c = frm.GetPixel(x, y)
-                Print(handle, c.B)
-                Print(handle, c.G)
-                Print(handle, c.R)
+                FilePut(handle, c.B)
+                FilePut(handle, c.G)
+                FilePut(handle, c.R)
             Next x
             If Bug > 0 Then
                 For i = 1 To Bug
-                    Print(handle, Fill)
+                    FilePut(handle, Fill)
                 Next i
             End If
         Next y

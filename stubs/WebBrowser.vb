@@ -30,15 +30,17 @@ Namespace Global.System.Windows.Forms
             Set(value As String)
                 Html = If(value, "")
                 Text = PlainText(Html)
+                [Select](0, 0)
             End Set
         End Property
 
         ''' <summary>
-        ''' Line breaks for block tags, tabs between table cells, then the tags go and the
-        ''' entities are decoded.
+        ''' Line breaks for block tags (but not inside table cells), tabs between table cells, then
+        ''' the tags go and the entities are decoded.
         ''' </summary>
         Private Shared Function PlainText(Html As String) As String
             Dim T As String = Regex.Replace(Html, "[\r\n]+", " ")
+            T = Regex.Replace(T, "<td[^>]*>.*?</td>", Function(Zelle) Regex.Replace(Zelle.Value, "<br[^>]*>", " "), RegexOptions.IgnoreCase)
             T = Regex.Replace(T, "<(br|/p|/tr|/h\d|/div|/li|/table)[^>]*>", vbCrLf, RegexOptions.IgnoreCase)
             T = Regex.Replace(T, "</t[dh]>", vbTab, RegexOptions.IgnoreCase)
             T = Regex.Replace(T, "<[^>]*>", "")

@@ -42,6 +42,19 @@ Module Programm
     End Sub
 
     ''' <summary>
+    ''' The example's consistent scenarios (Analysis > Consistent scenarios) in the result window.
+    ''' </summary>
+    Public Sub RechneBeispiel(ParamArray Optionen() As String)
+        Starte({"lang en", "strt 0", "scwl " & Beispiel}.Concat(Optionen).Concat({"run0"}).ToArray())
+    End Sub
+
+    Public ReadOnly Property Ausgabe As frmSAusgabe
+        Get
+            Return Global.ScenarioWizard.My.MyProject.Forms.frmSAusgabe
+        End Get
+    End Property
+
+    ''' <summary>
     ''' Runs Aktion while a timer closes every message box it opens; returns their texts.
     ''' </summary>
     Public Function Meldungen(Aktion As Action) As List(Of String)

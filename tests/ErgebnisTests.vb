@@ -1,0 +1,87 @@
+Public Class ErgebnisTests
+
+    Private ReadOnly Property Tableau As frmTableau
+        Get
+            Return Global.ScenarioWizard.My.MyProject.Forms.frmTableau
+        End Get
+    End Property
+
+    Private Function Spalten() As String()
+        Return Text.RegularExpressions.Regex.Matches(T_Tableau, X_TableauHeadrow & " (\d)").Cast(Of Text.RegularExpressions.Match).Select(Function(M) M.Groups(1).Value).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub TableauZeigtSpaltenJeSzenarioUndVerschiebt()
+        RechneBeispiel()
+        OptTabMerge = True
+        Ausgabe.cmdTableau.PerformClick()
+        Assert.Equal({"1", "2", "3"}, Spalten())
+        Assert.Equal(DesZahl, Text.RegularExpressions.Regex.Matches(T_Tableau, "<tr align='center'>").Count)
+        Assert.Contains("colspan=2>Energy price:<br>Low", T_Tableau)
+        Assert.Equal(T_Tableau, Tableau.webTableau.DocumentText)
+        Tableau.txtSznNr.Text = "2"
+        Tableau.cmdRechts.PerformClick()
+        Assert.Equal({"1", "3", "2"}, Spalten())
+        Tableau.cboDes.SelectedIndex = 2
+        Tableau.cmdHoch.PerformClick()
+        Assert.True(T_Tableau.IndexOf("Technology:") < T_Tableau.IndexOf("Energy price:"))
+        Tableau.cmdSort.PerformClick()
+        Assert.Equal({"1", "2", "3"}, Spalten())
+        Tableau.Close()
+    End Sub
+
+    Private Sub Haeufigkeiten(Grafik As Boolean, Gewichtet As Boolean, Absolut As Boolean)
+        Ausgabe.cmdStatistik.PerformClick()
+        Dim Optionen = Global.ScenarioWizard.My.MyProject.Forms.frmOptEnsStat
+        Optionen.optGraf.Checked = Grafik
+        Optionen.optText.Checked = Not Grafik
+        Optionen.optGew.Checked = Gewichtet
+        Optionen.optUng.Checked = Not Gewichtet
+        Optionen.optAbs.Checked = Absolut
+        Optionen.optRel.Checked = Not Absolut
+        Optionen.cmdOK.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub HaeufigkeitenNachDenDreiSchaltern()
+        RechneBeispiel("wght 1")
+        Haeufigkeiten(False, False, True)
+        Assert.Contains(X_Zusstat3 & X_Zusstat2, Ausgabe.webAusgabe.DocumentText)
+        Assert.Contains(">33.3 %<", Ausgabe.webAusgabe.DocumentText)
+        Haeufigkeiten(False, False, False)
+        Assert.Contains(">0.0 %<", Ausgabe.webAusgabe.DocumentText)
+        Assert.Equal(0.0!, YWert(1))
+        Haeufigkeiten(False, True, True)
+        Assert.Contains(X_Zusstat3 & X_Zusstat1, Ausgabe.webAusgabe.DocumentText)
+        Assert.Equal(100.0!, YWert(1) + YWert(2) + YWert(3), 3)
+        Assert.NotEqual(YWert(1), YWert(2))
+        Haeufigkeiten(True, False, True)
+        Application.DoEvents()
+        Dim Grafik = Global.ScenarioWizard.My.MyProject.Forms.frmGrafik
+        Assert.True(Grafik.Visible)
+        Assert.Equal(1, GraphType)
+        Assert.Equal(X_frmGrafik, Grafik.Text)
+        Assert.Contains(Color.DarkSeaGreen.ToArgb(), Enumerable.Range(0, Grafik.Width).Select(Function(X) Grafik.GetPixel(X, CInt(0.7 * Grafik.Height)).ToArgb()))
+        Grafik.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AktivPassivDiagrammWirdAlsBitmapGespeichert()
+        LadeBeispiel()
+        Haupt.mnuSystemGrid.PerformClick()
+        Application.DoEvents()
+        Dim Grafik = Global.ScenarioWizard.My.MyProject.Forms.frmGrafik
+        Assert.Equal(Haupt.mnuSystemGrid.Text & " " & CIMDateiName, Grafik.Text)
+        frm = Grafik
+        SaveGrafics()
+        Using Bild As New Bitmap("Grafics.bmp")
+            Assert.Equal(Grafik.Width, Bild.Width)
+            Assert.Equal(Grafik.Height, Bild.Height)
+            Assert.Equal(Grafik.GetPixel(Grafik.Width \ 2, Grafik.Height \ 2), Bild.GetPixel(Grafik.Width \ 2, Grafik.Height \ 2))
+            Assert.Contains(Color.Black.ToArgb(), Enumerable.Range(0, Bild.Width).Select(Function(X) Bild.GetPixel(X, Bild.Height \ 2).ToArgb()))
+        End Using
+        File.Delete("Grafics.bmp")
+        Grafik.Close()
+    End Sub
+
+End Class
