@@ -38,14 +38,14 @@ Module Programm
     ''' The example project loaded by the start script's scwl, which also enables the menus.
     ''' </summary>
     Public Sub LadeBeispiel()
-        Starte("lang en", "strt 0", "scwl " & Beispiel)
+        Starte("lang en", "strt 0", "icmx 0", "wght 0", "scwl " & Beispiel)
     End Sub
 
     ''' <summary>
     ''' The example's consistent scenarios (Analysis > Consistent scenarios) in the result window.
     ''' </summary>
     Public Sub RechneBeispiel(ParamArray Optionen() As String)
-        Starte({"lang en", "strt 0", "scwl " & Beispiel}.Concat(Optionen).Concat({"run0"}).ToArray())
+        Starte({"lang en", "strt 0", "icmx 0", "wght 0", "scwl " & Beispiel}.Concat(Optionen).Concat({"run0"}).ToArray())
     End Sub
 
     Public ReadOnly Property Ausgabe As frmSAusgabe
