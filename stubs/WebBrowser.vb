@@ -40,7 +40,7 @@ Namespace Global.System.Windows.Forms
         ''' </summary>
         Private Shared Function PlainText(Html As String) As String
             Dim T As String = Regex.Replace(Html, "[\r\n]+", " ")
-            T = Regex.Replace(T, "<td[^>]*>.*?</td>", Function(Zelle) Regex.Replace(Zelle.Value, "<br[^>]*>", " "), RegexOptions.IgnoreCase)
+            T = Regex.Replace(T, "<td[^>]*>(?:(?!<t[dr]|</td>).)*</td>", Function(Zelle) Regex.Replace(Zelle.Value, "<br[^>]*>", " "), RegexOptions.IgnoreCase)
             T = Regex.Replace(T, "<(br|/p|/tr|/h\d|/div|/li|/table)[^>]*>", vbCrLf, RegexOptions.IgnoreCase)
             T = Regex.Replace(T, "</t[dh]>", vbTab, RegexOptions.IgnoreCase)
             T = Regex.Replace(T, "<[^>]*>", "")
