@@ -25,6 +25,7 @@ Partial Class frmInfo
         'lblInfo1
         '
         Me.lblInfo1.Font = New System.Drawing.Font("Arial", 14.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblInfo1.AutoSize = True
         Me.lblInfo1.Location = New System.Drawing.Point(20, 15)
         Me.lblInfo1.Name = "lblInfo1"
         Me.lblInfo1.Size = New System.Drawing.Size(400, 35)
@@ -32,6 +33,7 @@ Partial Class frmInfo
         '
         'lblInfo2
         '
+        Me.lblInfo2.AutoSize = True
         Me.lblInfo2.Location = New System.Drawing.Point(20, 55)
         Me.lblInfo2.Name = "lblInfo2"
         Me.lblInfo2.Size = New System.Drawing.Size(400, 45)
@@ -39,6 +41,7 @@ Partial Class frmInfo
         '
         'lblInfo3
         '
+        Me.lblInfo3.AutoSize = True
         Me.lblInfo3.Location = New System.Drawing.Point(20, 110)
         Me.lblInfo3.Name = "lblInfo3"
         Me.lblInfo3.Size = New System.Drawing.Size(400, 150)

@@ -74,4 +74,33 @@ Public Class EditTests
         Editor.Close()
     End Sub
 
+    ''' <summary>
+    ''' Polar-2 descriptors (Options > Descriptor type): one cell per pair, the others follow it.
+    ''' </summary>
+    <Fact>
+    Public Sub BinaereZelleWirdAufDieZustaendeVerteilt()
+        Try
+            ResetScW()
+            Haupt.mnuDesTyp.PerformClick()
+            Global.ScenarioWizard.My.MyProject.Forms.frmMuster.optPol2.Checked = True
+            Global.ScenarioWizard.My.MyProject.Forms.frmMuster.cmdOK.PerformClick()
+            DesZahl = 2
+            DesName(1) = "A" : DesName(2) = "B"
+            ZusZahl(1) = 1 : ZusZahl(2) = 1
+            ReDim CIM(2, 2, 2, 2)
+            Global.ScenarioWizard.My.MyProject.Forms.frmDzlEdit.Show()
+            Global.ScenarioWizard.My.MyProject.Forms.frmDzlEdit.Close()
+            CIMFlag = True
+            NumberFlag = 0
+            Haupt.mnuCiBearbeiten.PerformClick()
+            Assert.Equal(DesZahl + 1, Global.ScenarioWizard.My.MyProject.Forms.frmEdit.grdEdit.RowCount)
+            Zelle(1, 2).Value = "2"
+            Global.ScenarioWizard.My.MyProject.Forms.frmEdit.cmdEnde.PerformClick()
+            Assert.Equal({2, -2, -2, 2}, {CIM(1, 2, 2, 2), CIM(1, 2, 2, 1), CIM(1, 1, 2, 2), CIM(1, 1, 2, 1)})
+            Assert.Equal(0, CIM(2, 2, 1, 2))
+        Finally
+            OptDesTyp1 = True : OptDesTyp2 = False : OptDesTyp3 = False : OptDesTyp4 = False
+        End Try
+    End Sub
+
 End Class
