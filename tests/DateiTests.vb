@@ -32,4 +32,38 @@ Public Class DateiTests
         Assert.Equal({""" 1 1 1 1""", """ 2 2 2 2""", """ 3 2 2 2"""}.OrderBy(Function(X) X), Szenarien.OrderBy(Function(X) X))
     End Sub
 
+    <Fact>
+    Public Sub ProjektOhneIndexMitMehrzeiligemText()
+        LadeBeispiel()
+        FlagIndex = False
+        Texte(2, 3) = "Erste Zeile" & vbCrLf & vbCrLf & "dritte Zeile"
+        Dim Ziel As String = Path.GetTempFileName()
+        ScwSpeichern(Ziel)
+        LadeBeispiel()
+        ScwLaden(Ziel)
+        Assert.Equal(4, DesZahl)
+        Assert.Equal(0, AssCount)
+        Assert.False(FlagIndex)
+        Assert.Equal("Erste Zeile" & vbCrLf & vbCrLf & "dritte Zeile", Texte(2, 3))
+        Assert.Equal(-2, CIM(1, 3, 4, 1))
+    End Sub
+
+    <Fact>
+    Public Sub DeskriptorlisteHinUndZurueck()
+        LadeBeispiel()
+        Dim Ziel As String = Path.GetTempFileName()
+        DzlSpeichern(Ziel)
+        DesZahl = 1
+        DesName(4) = ""
+        ZusName(1, 3) = ""
+        DzlLaden(Ziel)
+        Assert.Equal(4, DesZahl)
+        Assert.Equal({3, 2, 2, 2}, ZusZahl.Skip(1).Take(4))
+        Assert.Equal("Climate policy", DesName(4))
+        Assert.Equal("Decline", ZusName(1, 3))
+        Assert.Equal("Dec", ZusNameK(1, 3))
+        Assert.True(DZLOpen And Not CIMFlag)
+        Assert.Equal(0, CIM(1, 3, 4, 1))
+    End Sub
+
 End Class
