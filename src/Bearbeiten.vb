@@ -275,6 +275,22 @@ Module Bearbeiten
     End Function
 
     ''' <summary>
+    ''' X_Quota text of the sector from Quelle to Ziel: no data and no text, one of them, or both.
+    ''' </summary>
+    Public Function Quote(ByVal Quelle As Integer, ByVal Ziel As Integer) As String
+        Dim a, b As Integer
+        Dim Daten As Boolean = False
+        For a = 1 To ZusZahl(Quelle)
+            For b = 1 To ZusZahl(Ziel)
+                If CIM(Quelle, a, Ziel, b) <> 0 Then Daten = True
+            Next b
+        Next a
+        If Daten And Texte(Quelle, Ziel) <> "" Then Return X_Quota3
+        If Daten Or Texte(Quelle, Ziel) <> "" Then Return X_Quota2
+        Return X_Quota1
+    End Function
+
+    ''' <summary>
     ''' Prints the multi-state matrix into the rectangle x1, y1 to x2, y2 of g. It works on copies
     ''' (Code1, ZusAnz1 and the name arrays ending in 1), so hiding empty columns leaves CIM, ErgDat
     ''' and the name lists untouched. The copies hold at most 9 states per descriptor.

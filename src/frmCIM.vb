@@ -56,27 +56,14 @@ Friend Class frmCIM
             .AutoResizeRowHeadersWidth(DataGridViewRowHeadersWidthSizeMode.AutoSizeToAllHeaders)
         End With
         txtExp.Text = Texte(RedRow, RedCol)
-        Quote()
+        Status()
     End Sub
 
     ''' <summary>
     ''' Whether the sector holds data, text, both or neither.
     ''' </summary>
-    Private Sub Quote()
-        Dim J, L As Integer
-        Dim Daten As Boolean = False
-        For J = 1 To ZusZahl(RedRow)
-            For L = 1 To ZusZahl(RedCol)
-                If CIM(RedRow, J, RedCol, L) <> 0 Then Daten = True
-            Next L
-        Next J
-        If Daten And Texte(RedRow, RedCol) <> "" Then
-            lblQuota.Text = DesName(RedRow) & " -> " & DesName(RedCol) & X_Quota3
-        ElseIf Daten Or Texte(RedRow, RedCol) <> "" Then
-            lblQuota.Text = DesName(RedRow) & " -> " & DesName(RedCol) & X_Quota2
-        Else
-            lblQuota.Text = DesName(RedRow) & " -> " & DesName(RedCol) & X_Quota1
-        End If
+    Private Sub Status()
+        lblQuota.Text = DesName(RedRow) & " -> " & DesName(RedCol) & Quote(RedRow, RedCol)
         lblSaved.Text = ""
     End Sub
 
@@ -99,7 +86,7 @@ Friend Class frmCIM
         End If
         CIMFlag = True
         CimMod = True
-        Quote()
+        Status()
         lblSaved.Text = X_EditSec_Save
     End Sub
 

@@ -111,4 +111,20 @@ Abbruch:
         FileClose(output_file)
     End Sub
 
+    ''' <summary>
+    ''' Shows the scenario report on Wahl in the current language. Sprache outside 1 to 3 shows
+    ''' the window with no text generated.
+    ''' </summary>
+    Friend Sub Bericht()
+        Show()
+        Select Case Sprache
+            Case 1
+                Call Kommentar_dt()
+            Case 2
+                Call Kommentar_en()
+            Case 3
+                Call Kommentar_es()
+        End Select
+    End Sub
+
 End Class

@@ -206,22 +206,6 @@ Friend Class frmPresenter
     End Sub
 
     ''' <summary>
-    ''' X_Quota text of the sector from Quelle to Ziel: no data and no text, one of them, or both.
-    ''' </summary>
-    Private Function Quote(ByVal Quelle As Integer, ByVal Ziel As Integer) As String
-        Dim a, b As Integer
-        Dim Daten As Boolean = False
-        For a = 1 To ZusZahl(Quelle)
-            For b = 1 To ZusZahl(Ziel)
-                If CIM(Quelle, a, Ziel, b) <> 0 Then Daten = True
-            Next b
-        Next a
-        If Daten And Texte(Quelle, Ziel) <> "" Then Return X_Quota3
-        If Daten Or Texte(Quelle, Ziel) <> "" Then Return X_Quota2
-        Return X_Quota1
-    End Function
-
-    ''' <summary>
     ''' My Scenario with the check on: marks each descriptor whose chosen state has a balance more
     ''' than Imax below the best state's, as Sukzession judges it; the impact score of the choice.
     ''' </summary>
@@ -320,15 +304,7 @@ Friend Class frmPresenter
     ''' The scenario justification: the report on the chosen states.
     ''' </summary>
     Private Sub lblStory_Click(sender As Object, e As EventArgs) Handles lblStory.Click
-        frmKomment.Show()
-        Select Case Sprache
-            Case 1
-                Call Kommentar_dt()
-            Case 2
-                Call Kommentar_en()
-            Case 3
-                Call Kommentar_es()
-        End Select
+        frmKomment.Bericht()
         frmKomment.Text = X_ScenJust
     End Sub
 

@@ -334,16 +334,7 @@ ErrorHandler:
             '
         Next i
 
-        frmKomment.Show()
-        ' Sprache outside 1 to 3 shows the commentary window with no text generated.
-        Select Case Sprache
-            Case 1
-                Call Kommentar_dt()
-            Case 2
-                Call Kommentar_en()
-            Case 3
-                Call Kommentar_es()
-        End Select
+        frmKomment.Bericht()
 
     End Sub
 

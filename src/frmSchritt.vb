@@ -51,15 +51,7 @@ Friend Class frmSchritt
     ''' The report on the current choice Wahl.
     ''' </summary>
     Private Sub cmdKommentar_Click(sender As Object, e As EventArgs) Handles cmdKommentar.Click
-        frmKomment.Show()
-        Select Case Sprache
-            Case 1
-                Call Kommentar_dt()
-            Case 2
-                Call Kommentar_en()
-            Case 3
-                Call Kommentar_es()
-        End Select
+        frmKomment.Bericht()
     End Sub
 
     ''' <summary>
