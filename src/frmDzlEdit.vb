@@ -289,6 +289,8 @@ Friend Class frmDzlEdit
             End If
             ' Cells of the new row are unlocked only while DesZahl stays below 199.
             If DesZahl < 199 Then
+                grdDzl.Rows(DesZahl).ReadOnly = False
+                For j = 1 To 9 : grdDzl(j, DesZahl).ReadOnly = True : Next j
                 grdDzl.CurrentCell = grdDzl(0, DesZahl)
                 grdDzl.CurrentCell.ReadOnly = False
                 grdDzl.CurrentCell.Style.BackColor = System.Drawing.Color.LightGray

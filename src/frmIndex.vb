@@ -194,6 +194,7 @@ Public Class frmIndex
 
         'Ensure grid visibility
 
+        grdZus.AutoResizeColumns()
         WidthTotal = 35
         For m = 0 To 2 * AssCount - 1
             WidthTotal = WidthTotal + grdZus.Columns(m).Width

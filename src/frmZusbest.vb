@@ -14,7 +14,7 @@ Friend Class frmZusbest
 
     End Sub
 
-    Private Sub frmZusbest_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+    Private Sub frmZusbest_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Dim i As Integer, js As Integer, j As Integer, iAlt As Integer
 
         ' Closing clears every chosen state and blanks all marks.
@@ -78,6 +78,7 @@ Friend Class frmZusbest
             ReDim ScnFilter(DesZahl, ZusZahlM)
         End If
 
+        grdZus.AutoResizeColumns()
         Breite = grdZus.Columns(0).Width + grdZus.Columns(1).Width + 35
 
         Dim dpiX As Integer = CInt(Me.CreateGraphics().DpiX)

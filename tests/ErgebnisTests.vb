@@ -1,3 +1,5 @@
+Imports System.Reflection
+
 Public Class ErgebnisTests
 
     Private ReadOnly Property Tableau As frmTableau
@@ -82,6 +84,25 @@ Public Class ErgebnisTests
         End Using
         File.Delete("Grafics.bmp")
         Grafik.Close()
+    End Sub
+
+    <Fact>
+    Public Sub FilterUndSchliessenGibtDieVolleListe()
+        RechneBeispiel("icmx 1")
+        Assert.Equal(5, SznZahl)
+        Ausgabe.cmdFilter.PerformClick()
+        Dim Filter = Global.ScenarioWizard.My.MyProject.Forms.frmZusbest
+        Assert.True(Filter.grdZus.Width > Filter.grdZus.Columns(0).Width)
+        ' Row 1 is Economy: Growth.
+        Filter.grdZus.CurrentCell = Filter.grdZus(1, 1)
+        GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Filter.grdZus, {New DataGridViewCellEventArgs(1, 1)})
+        Assert.True(SznZahl < 5)
+        For S = 1 To SznZahl
+            Assert.StartsWith(" 1", SznList(S))
+        Next
+        Filter.Close()
+        Assert.Equal(5, SznZahl)
+        Assert.Equal(1, FilterContext)
     End Sub
 
 End Class
