@@ -4,6 +4,7 @@ Partial Module Auswertung
     Public Sub SelectionManager()
         Dim SelDesMat(,), SelDiv, SelEntry, SchritZaehl, n, h, ho, k, KOTemp As Integer, SelMan1(), SelMan4() As String, SelMan5(,) As Integer, SelText As String, SelZeiger As Integer, BubbleBreak As Boolean, DesMat(,) As Integer, Selection() As Integer
         Dim SelOrd() As Integer, SelList3() As Integer, SelGrad() As Integer, SelDesOrd(,) As Integer
+        Dim SelGew() As Double, GewTemp As Double
 
         ' Every run restarts from the saved full scenario set, so repeated runs never narrow a
         ' list that an earlier run already shortened.
@@ -48,6 +49,9 @@ Partial Module Auswertung
                         SelZeiger = WT(k)
                         WT(k) = WT(k + 1)
                         WT(k + 1) = SelZeiger
+                        GewTemp = gList(k)
+                        gList(k) = gList(k + 1)
+                        gList(k + 1) = GewTemp
                         SelZeiger = KO(k)
                         KO(k) = KO(k + 1)
                         KO(k + 1) = SelZeiger
@@ -75,6 +79,7 @@ Partial Module Auswertung
             ReDim SelGrad(SznZahl)    '  Vector NIK
             ReDim SelMan5(AssCount, SznZahl)    '  Matrix Idx
             ReDim SelMan4(SznZahl)    '  Vector SznTitel
+            ReDim SelGew(SznZahl)
             ReDim Selection(SznZahl)
 
             For k = 1 To SznZahl - 1
@@ -144,6 +149,7 @@ Partial Module Auswertung
                 SelList3(k) = KO(Selection(k))
                 SelGrad(k) = NIK(Selection(k))
                 SelOrd(k) = WT(Selection(k))
+                SelGew(k) = gList(Selection(k))
                 For n = 1 To AssCount
                     SelMan5(n, k) = IdxS(n, Selection(k))
                 Next n
@@ -154,6 +160,7 @@ Partial Module Auswertung
                 KO(k) = SelList3(k)
                 NIK(k) = SelGrad(k)
                 WT(k) = SelOrd(k)
+                gList(k) = SelGew(k)
                 For n = 1 To AssCount
                     IdxS(n, k) = SelMan5(n, k)
                 Next n
@@ -181,6 +188,9 @@ Partial Module Auswertung
                         SelZeiger = WT(k)
                         WT(k) = WT(k + 1)
                         WT(k + 1) = SelZeiger
+                        GewTemp = gList(k)
+                        gList(k) = gList(k + 1)
+                        gList(k + 1) = GewTemp
                         SelZeiger = KO(k)
                         KO(k) = KO(k + 1)
                         KO(k + 1) = SelZeiger
@@ -208,6 +218,7 @@ Partial Module Auswertung
             ReDim SelGrad(SznZahl)  '  Vector NIK
             ReDim SelMan5(AssCount, SznZahl)     '  Matrix Idx
             ReDim SelMan4(SznZahl)    '  Vector SznTitel
+            ReDim SelGew(SznZahl)
             ReDim Selection(SznZahl)
 
             For k = 1 To SznZahl - 1
@@ -261,6 +272,7 @@ Partial Module Auswertung
                 SelList3(k) = KO(Selection(k))
                 SelGrad(k) = NIK(Selection(k))
                 SelOrd(k) = WT(Selection(k))
+                SelGew(k) = gList(Selection(k))
                 For n = 1 To AssCount
                     SelMan5(n, k) = IdxS(n, Selection(k))
                 Next n
@@ -271,6 +283,7 @@ Partial Module Auswertung
                 KO(k) = SelList3(k)
                 NIK(k) = SelGrad(k)
                 WT(k) = SelOrd(k)
+                gList(k) = SelGew(k)
                 For n = 1 To AssCount
                     IdxS(n, k) = SelMan5(n, k)
                 Next n
@@ -291,6 +304,9 @@ Partial Module Auswertung
                         SelZeiger = WT(k)
                         WT(k) = WT(k + 1)
                         WT(k + 1) = SelZeiger
+                        GewTemp = gList(k)
+                        gList(k) = gList(k + 1)
+                        gList(k + 1) = GewTemp
                         SelZeiger = KO(k)
                         KO(k) = KO(k + 1)
                         KO(k + 1) = SelZeiger
@@ -319,6 +335,7 @@ Partial Module Auswertung
             ReDim SelGrad(SznZahl)  '  Vector NIK
             ReDim SelMan5(AssCount, SznZahl)     '  Matrix Idx
             ReDim SelMan4(SznZahl)    '  Vector SznTitel
+            ReDim SelGew(SznZahl)
             ReDim Selection(SznZahl)
 
             '   Initialisierung -> Zählerbereinigung
@@ -377,6 +394,7 @@ Partial Module Auswertung
                 SelList3(k) = KO(Selection(k))
                 SelGrad(k) = NIK(Selection(k))
                 SelOrd(k) = WT(Selection(k))
+                SelGew(k) = gList(Selection(k))
                 For n = 1 To AssCount
                     SelMan5(n, k) = IdxS(n, Selection(k))
                 Next n
@@ -387,6 +405,7 @@ Partial Module Auswertung
                 KO(k) = SelList3(k)
                 NIK(k) = SelGrad(k)
                 WT(k) = SelOrd(k)
+                gList(k) = SelGew(k)
                 For n = 1 To AssCount
                     IdxS(n, k) = SelMan5(n, k)
                 Next n

@@ -33,6 +33,7 @@ Partial Module Auswertung
         Dim WTS() As Integer
         Dim IdxSS(,) As Integer
         Dim SznTitelS() As String
+        Dim gListS() As Double, TempG As Double
         Dim DisH(,) As Integer
 
         Dim tab(,) As Integer
@@ -122,6 +123,9 @@ Partial Module Auswertung
                     Vergl = WT(i)               ' Beispiel 1.8.3 Design 1.8.3.
                     WT(i) = WT(i + 1)           ' Fehler, da WT nicht sortiert wurde ; Keine Fehler bei strat. Zufall
                     WT(i + 1) = Vergl           ' DieGewichtungen wurden nicht umsortiert.
+                    TempG = gList(i)
+                    gList(i) = gList(i + 1)
+                    gList(i + 1) = TempG
                     Vergl = KO(i)
                     KO(i) = KO(i + 1)
                     KO(i + 1) = Vergl
@@ -154,6 +158,7 @@ Partial Module Auswertung
             ReDim NIKS(SznZahl)
             ReDim IdxSS(AssCount, SznZahl)
             ReDim SznTitelS(SznZahl)
+            ReDim gListS(SznZahl)
             ' *** 1. Bestimmung der MaxOpt - maximale Distanz - maximale Anzahl´ der MaxOpt-Paare ***
             ' Dann aus den möglichen Paaren eins auswählen
             RelDis = 0
@@ -249,6 +254,7 @@ Partial Module Auswertung
                 KOS(i) = KO(haIdx(i))
                 NIKS(i) = NIK(haIdx(i))
                 WTS(i) = WT(haIdx(i))
+                gListS(i) = gList(haIdx(i))
                 For j = 1 To AssCount
                     IdxSS(j, i) = IdxS(j, haIdx(i))
                 Next j
@@ -259,6 +265,7 @@ Partial Module Auswertung
                 KO(i) = KOS(i)
                 NIK(i) = NIKS(i)
                 WT(i) = WTS(i)
+                gList(i) = gListS(i)
                 For j = 1 To AssCount
                     IdxS(j, i) = IdxSS(j, i)
                 Next j
@@ -313,6 +320,7 @@ Partial Module Auswertung
                 KOS(i) = KO(haIdx(i))
                 NIKS(i) = NIK(haIdx(i))
                 WTS(i) = WT(haIdx(i))
+                gListS(i) = gList(haIdx(i))
                 For j = 1 To AssCount
                     IdxSS(j, i) = IdxS(j, haIdx(i))
                 Next j
@@ -323,6 +331,7 @@ Partial Module Auswertung
                 KO(i) = KOS(i)
                 NIK(i) = NIKS(i)
                 WT(i) = WTS(i)
+                gList(i) = gListS(i)
                 For j = 1 To AssCount
                     IdxS(j, i) = IdxSS(j, i)
                 Next j
@@ -339,6 +348,7 @@ Partial Module Auswertung
             ReDim NIKS(SznZahl)
             ReDim IdxSS(AssCount, SznZahl)
             ReDim SznTitelS(SznZahl)
+            ReDim gListS(SznZahl)
             ' *** Schreiben der Stufen aus SznList in tab2 und in tab ***
             For i = 1 To SznZahl
                 For j = 1 To DesZahl
@@ -400,6 +410,7 @@ Partial Module Auswertung
                 KOS(i) = KO(haIdx(i))
                 NIKS(i) = NIK(haIdx(i))
                 WTS(i) = WT(haIdx(i))
+                gListS(i) = gList(haIdx(i))
                 For j = 1 To AssCount
                     IdxSS(j, i) = IdxS(j, haIdx(i))
                 Next j
@@ -410,6 +421,7 @@ Partial Module Auswertung
                 KO(i) = KOS(i)
                 NIK(i) = NIKS(i)
                 WT(i) = WTS(i)
+                gList(i) = gListS(i)
                 For j = 1 To AssCount
                     IdxS(j, i) = IdxSS(j, i)
                 Next j

@@ -1911,7 +1911,8 @@ Module Bearbeiten
         'DateiPfad und Dateinamen löschen
         CIMDateiName = ""
         ' Names, texts and CIM are cleared using the current DesZahl and ZusZahl, so this must run
-        ' before both are set to 0.
+        ' before both are set to 0. Row 0 of Texte holds the project text.
+        For J = 0 To DesZahl : Texte(0, J) = "" : Next J
         For I = 1 To DesZahl
             DesName(I) = ""                        'alles Löschen
             DesNameK(I) = ""
@@ -2053,6 +2054,7 @@ Module Bearbeiten
     Public Sub Sort()
         'Szenarioliste anhand der gewählten Kriterien sortieren
         Dim I As Integer, J As Integer, K As Integer
+        Dim G As Double
         Dim Sortflag1 As Boolean, Sortflag2 As Boolean, A1 As String
 
         Do
@@ -2070,9 +2072,9 @@ Module Bearbeiten
                     A1 = SznList(I)
                     SznList(I) = SznList(I + 1)
                     SznList(I + 1) = A1
-                    K = gList(I)
+                    G = gList(I)
                     gList(I) = gList(I + 1)
-                    gList(I + 1) = K
+                    gList(I + 1) = G
                     K = WT(I)
                     WT(I) = WT(I + 1)
                     WT(I + 1) = K

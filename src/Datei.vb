@@ -1524,13 +1524,13 @@ Abbruch:
 
         handle = FreeFile()
         FileOpen(handle, ScwName, OpenMode.Output)
-        ' The title comes from CIMDateiName, or else from the file name after the last "\". Every
+        ' The title comes from CIMDateiName, or else from the file name after the last "\" or "/". Every
         ' ".scw" is then removed, case-sensitively, and the result becomes the new CIMDateiName.
         title = CIMDateiName
         If title = "" Then
             i = Len(ScwName)
             For c = i To 1 Step -1
-                If Mid$(ScwName, c, 1) <> "\" Then
+                If Mid$(ScwName, c, 1) <> "\" And Mid$(ScwName, c, 1) <> "/" Then
                     title = Microsoft.VisualBasic.Mid$(ScwName, c, 1) & title
                 Else
                     Exit For

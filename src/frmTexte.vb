@@ -33,6 +33,7 @@ Public Class frmTexte
                     zTexte = "lang es" & vbCrLf
             End Select
             ' Replaces the file with the language line followed by the box text.
+            IO.Directory.CreateDirectory(zPath & "\ScW")
             IO.File.WriteAllText(zPath & "\ScW\ScenarioWizard.ini", zTexte & txtTexte.Text)
         End If
 

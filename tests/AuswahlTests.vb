@@ -72,4 +72,38 @@ Public Class AuswahlTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub SortierenNachGewichtBehaeltDieGewichte()
+        Starte("lang en", "strt 0", "icmx 1", "wght 1", "scwl " & Beispiel, "run0", "sort 2")
+        Assert.Equal({6, 5.5, 13 / 3, 25 / 6, 4}, gList.Skip(1).Take(5).ToArray())
+        Assert.Equal(" 3 2 2 2", SznList(1))
+        OptSort1 = True : OptSort3 = False
+    End Sub
+
+    <Fact>
+    Public Sub JedeAuswahlBehaeltDieGewichteIhrerSzenarien()
+        RechneBeispiel("icmx 1", "wght 1")
+        Dim Gewicht = Enumerable.Range(1, SznZahl).ToDictionary(Function(S) SznList(S), Function(S) gList(S))
+        Haupt.mnuConSelMan.PerformClick()
+        Manager.txtNumber.Text = "3"
+        Manager.txtDiversity.Text = "1"
+        Try
+            For Each Schlau In {True, False}
+                optSmartSelection = Schlau
+                For Each Option_ In {Manager.optAus, Manager.optNum, Manager.optRes, Manager.optDiv}
+                    Option_.Checked = True
+                    Manager.cmdOK.PerformClick()
+                    For S = 1 To SznZahl
+                        Assert.Equal(Gewicht(SznList(S)), gList(S))
+                    Next
+                Next
+            Next
+        Finally
+            optSmartSelection = True
+            Manager.optAus.Checked = True
+            Manager.cmdOK.PerformClick()
+            Manager.Close()
+        End Try
+    End Sub
+
 End Class

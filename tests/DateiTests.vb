@@ -66,4 +66,23 @@ Public Class DateiTests
         Assert.Equal(0, CIM(1, 3, 4, 1))
     End Sub
 
+    <Fact>
+    Public Sub NeuesProjektHeisstWieSeineDatei()
+        LadeBeispiel()
+        CIMDateiName = ""
+        Dim Ziel As String = Path.Combine(Path.GetTempPath(), "built.scw")
+        ScwSpeichern(Ziel)
+        Assert.Equal("built", File.ReadAllLines(Ziel)(1))
+    End Sub
+
+    <Fact>
+    Public Sub ZuruecksetzenLoeschtDenProjekttext()
+        LadeBeispiel()
+        Assert.NotEqual("", Texte(0, 0))
+        CimMod = False
+        Haupt.mnuResetScW.PerformClick()
+        Assert.Equal(0, DesZahl)
+        Assert.Equal("", Texte(0, 0))
+    End Sub
+
 End Class
