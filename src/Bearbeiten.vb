@@ -275,6 +275,27 @@ Module Bearbeiten
     End Function
 
     ''' <summary>
+    ''' With an impact matrix the analysis menus are on and mnuZufall is off (the structure editor
+    ''' closed with a matrix, the matrix editor's Accept).
+    ''' </summary>
+    Public Sub MatrixMenues()
+        frmMain.mnuDzlSpeichern.Enabled = True
+        frmMain.mnuProjectInfo.Enabled = True
+        frmMain.mnuFaktor.Enabled = True
+        frmMain.mnuTransponieren.Enabled = True
+        frmMain.mnuCiStandard.Enabled = True
+        frmMain.mnuZufall.Enabled = False
+        frmMain.mnuZusBest.Enabled = True
+        frmMain.mnuKonsStat.Enabled = True
+        frmMain.mnuCiEinzel.Enabled = True
+        frmMain.mnuCiStatAtt.Enabled = True
+        frmMain.mnuSystemGrid.Enabled = True
+        frmMain.mnuProfilAnaP.Enabled = True
+        frmMain.mnuDesPower.Enabled = True
+        frmMain.mnuEinflAna.Enabled = True
+    End Sub
+
+    ''' <summary>
     ''' X_Quota text of the sector from Quelle to Ziel: no data and no text, one of them, or both.
     ''' </summary>
     Public Function Quote(ByVal Quelle As Integer, ByVal Ziel As Integer) As String

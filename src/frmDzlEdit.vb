@@ -120,20 +120,7 @@ Friend Class frmDzlEdit
             ' With an impact matrix, the analysis menus are on and mnuZufall is off. Without one,
             ' only mnuZufall is on.
             If CIMFlag = True Then
-                frmMain.mnuDzlSpeichern.Enabled = True
-                frmMain.mnuProjectInfo.Enabled = True
-                frmMain.mnuFaktor.Enabled = True
-                frmMain.mnuTransponieren.Enabled = True
-                frmMain.mnuCiStandard.Enabled = True
-                frmMain.mnuZufall.Enabled = False
-                frmMain.mnuZusBest.Enabled = True
-                frmMain.mnuKonsStat.Enabled = True
-                frmMain.mnuCiEinzel.Enabled = True
-                frmMain.mnuCiStatAtt.Enabled = True
-                frmMain.mnuSystemGrid.Enabled = True
-                frmMain.mnuProfilAnaP.Enabled = True
-                frmMain.mnuDesPower.Enabled = True
-                frmMain.mnuEinflAna.Enabled = True
+                MatrixMenues()
             Else
                 frmMain.mnuFaktor.Enabled = False
                 frmMain.mnuTransponieren.Enabled = False

@@ -111,6 +111,7 @@ Friend Class frmEdit
             Next I
         End If
         CIMFlag = True
+        MatrixMenues()
         CimOpen = False
         ModSave = True
         CimMod = True
@@ -152,7 +153,7 @@ Friend Class frmEdit
                 DruckDokument.Print()
             End If
         Catch ex As Exception
-            MessageBox.Show("Printer Error", ex.Message)
+            MessageBox.Show(ex.Message, "Printer Error")
         End Try
     End Sub
 

@@ -25,6 +25,7 @@ Friend Class frmOptEnsStat
         optUng.Checked = Not GewFlag
         optAbs.Checked = AbsFlag
         optRel.Checked = Not AbsFlag
+        If OptWeight = 1 Then optGew.Enabled = False : optUng.Checked = True
     End Sub
 
     Private Sub cmdOK_Click(sender As Object, e As EventArgs) Handles cmdOK.Click

@@ -68,7 +68,7 @@ Friend Class frmTxtAusgabe
             End If
 
         Catch ex As Exception
-            MessageBox.Show("Printer Error", ex.Message)
+            MessageBox.Show(ex.Message, "Printer Error")
         End Try
 
     End Sub

@@ -103,4 +103,40 @@ Public Class EditTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A project from nothing: two descriptors with two states each, A1 and B1 (A2 and B2) pushing
+    ''' each other. Grid rows 3 and 4 are A1 and A2, rows 6 and 7 B1 and B2; columns 1, 2, 4, 5.
+    ''' </summary>
+    <Fact>
+    Public Sub NeueMatrixGibtDieAuswertungFrei()
+        ResetScW()
+        Haupt.mnuDzlBearbeiten.PerformClick()
+        Dim Struktur = Global.ScenarioWizard.My.MyProject.Forms.frmDzlEdit
+        For D = 1 To 2
+            Struktur.grdDzl.CurrentCell = Struktur.grdDzl(1, D)
+            Struktur.cmdNeu.PerformClick()
+            Assert.True(StrukturTests.Tippe(Struktur.grdDzl, D, 0, "AB".Substring(D - 1, 1)))
+            For Z = 1 To 2
+                Assert.True(StrukturTests.Tippe(Struktur.grdDzl, D, Z, "AB".Substring(D - 1, 1) & Z))
+            Next
+        Next
+        Struktur.cmdEnde.PerformClick()
+        Assert.False(Haupt.mnuCiStatAtt.Enabled)
+        NumberFlag = 0
+        Haupt.mnuCiBearbeiten.PerformClick()
+        For Each Zeile In {3, 4, 6, 7}
+            For Each Spalte In {1, 2, 4, 5}
+                If (Zeile < 5) <> (Spalte < 3) Then Zelle(Zeile, Spalte).Value = If((Zeile Mod 3 = 0) = (Spalte Mod 3 = 1), "2", "-2")
+            Next
+        Next
+        Global.ScenarioWizard.My.MyProject.Forms.frmEdit.cmdEnde.PerformClick()
+        Assert.Equal(2, CIM(1, 1, 2, 1))
+        Assert.Equal(-2, CIM(2, 2, 1, 1))
+        Assert.True(Haupt.mnuCiStatAtt.Enabled And Haupt.mnuKonsStat.Enabled And Haupt.mnuCiEinzel.Enabled)
+        Haupt.mnuCiStatAtt.PerformClick()
+        Assert.Equal(2, SznZahl)
+        Assert.Equal({" 1 1", " 2 2"}, SznList.Skip(1).Take(2).OrderBy(Function(X) X))
+        Ausgabe.Close()
+    End Sub
+
 End Class

@@ -105,4 +105,16 @@ Public Class ErgebnisTests
         Assert.Equal(1, FilterContext)
     End Sub
 
+    <Fact>
+    Public Sub GewichtetNurMitGewichten()
+        RechneBeispiel("wght 0")
+        GewFlag = True
+        Ausgabe.cmdStatistik.PerformClick()
+        Dim Optionen = Global.ScenarioWizard.My.MyProject.Forms.frmOptEnsStat
+        Assert.False(Optionen.optGew.Enabled)
+        Optionen.optText.Checked = True
+        Optionen.cmdOK.PerformClick()
+        Assert.DoesNotContain("NaN", Ausgabe.webAusgabe.DocumentText)
+    End Sub
+
 End Class
