@@ -94,8 +94,7 @@ Public Class ErgebnisTests
         Dim Filter = Global.ScenarioWizard.My.MyProject.Forms.frmZusbest
         Assert.True(Filter.grdZus.Width > Filter.grdZus.Columns(0).Width)
         ' Row 1 is Economy: Growth.
-        Filter.grdZus.CurrentCell = Filter.grdZus(1, 1)
-        GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Filter.grdZus, {New DataGridViewCellEventArgs(1, 1)})
+        StrukturTests.Klicke(Filter.grdZus, 1, 1)
         Assert.True(SznZahl < 5)
         For S = 1 To SznZahl
             Assert.StartsWith(" 1", SznList(S))
@@ -115,6 +114,49 @@ Public Class ErgebnisTests
         Optionen.optText.Checked = True
         Optionen.cmdOK.PerformClick()
         Assert.DoesNotContain("NaN", Ausgabe.webAusgabe.DocumentText)
+    End Sub
+
+    ''' <summary>
+    ''' Options > Output options: sort by total impact score and codes; the codes enable Txt, which
+    ''' shows the chosen scenario with its states.
+    ''' </summary>
+    <Fact>
+    Public Sub AusgabeoptionenUndTxt()
+        RechneBeispiel("icmx 1")
+        Try
+            Haupt.mnuSchrift.PerformClick()
+            Dim Optionen = Global.ScenarioWizard.My.MyProject.Forms.frmFont
+            Optionen.optWT.Checked = True
+            Optionen.opt1.Checked = True
+            Optionen.cmdOK.PerformClick()
+            Assert.Equal(WT.Skip(1).Take(SznZahl).OrderByDescending(Function(W) W), WT.Skip(1).Take(SznZahl))
+            For S = 1 To SznZahl
+                Assert.Contains("<tr><td>" & Str(S) & "</td><td></td>" & String.Concat(SznList(S).Split({" "c}, StringSplitOptions.RemoveEmptyEntries).Select(Function(Z) "<td align=center>" & Z & "</td>")), Ausgabe.webAusgabe.DocumentText)
+            Next
+            Assert.True(Ausgabe.cmdLT.Enabled)
+            Ausgabe.txtSznNr.Text = "2"
+            Ausgabe.cmdLT.PerformClick()
+            Dim Text As String = Global.ScenarioWizard.My.MyProject.Forms.frmAusgabe.webAusgabe.DocumentText
+            For D = 1 To DesZahl
+                Assert.Contains("<td bgcolor='#EEECE1'>" & DesName(D) & "</td><td bgcolor='#EEECE1'>" & ZusName(D, Val(Mid(SznList(2), 2 * D, 1))) & "</td>", Text)
+            Next
+            Assert.Contains(X_frmSAusgabe_Proto12 & ": " & Str(WT(2)), Text)
+        Finally
+            OptAus1 = False : OptAus3 = True : OptSort5 = False : OptSort1 = True
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WirkungsdiagrammZeigtDieZustaendeDesSzenarios()
+        RechneBeispiel()
+        Ausgabe.txtSznNr.Text = "3"
+        Ausgabe.cmdID.PerformClick()
+        Application.DoEvents()
+        Dim Diagramm = Global.ScenarioWizard.My.MyProject.Forms.frmImpDiag
+        Assert.True(Diagramm.Visible)
+        Dim Zustaende = CType(GetType(frmImpDiag).GetField("ZName", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Diagramm), String())
+        Assert.Equal(Enumerable.Range(1, DesZahl).Select(Function(D) ZusName(D, Val(Mid(SznList(3), 2 * D, 1)))), Zustaende.Skip(1))
+        Diagramm.Close()
     End Sub
 
 End Class

@@ -55,9 +55,10 @@ Module Programm
     End Property
 
     ''' <summary>
-    ''' Runs Aktion while a timer closes every message box it opens; returns their texts.
+    ''' Runs Aktion while a timer closes every message box it opens and answers its file dialog
+    ''' with Datei, typed into the file name field; returns the texts of the message boxes.
     ''' </summary>
-    Public Function Meldungen(Aktion As Action) As List(Of String)
+    Public Function Meldungen(Aktion As Action, Optional Datei As String = Nothing) As List(Of String)
         Dim Texte As New List(Of String)
         Dim Uhr As New Timer With {.Interval = 50}
         AddHandler Uhr.Tick, Sub()
@@ -68,6 +69,11 @@ Module Programm
                                          Next
                                          F.Close()
                                      End If
+                                     Dim Name = Alle(F).OfType(Of Label).FirstOrDefault(Function(L) L.Text.StartsWith("File name"))
+                                     If Datei IsNot Nothing AndAlso Name IsNot Nothing AndAlso F.Visible Then
+                                         Alle(F).OfType(Of ComboBox).OrderBy(Function(C) Math.Abs(C.Top - Name.Top)).First().Text = Datei
+                                         Alle(F).OfType(Of Button).First(Function(B) B.Text = "Open" Or B.Text = "Save").PerformClick()
+                                     End If
                                  Next
                              End Sub
         Uhr.Start()
@@ -77,6 +83,10 @@ Module Programm
             Uhr.Stop()
         End Try
         Return Texte
+    End Function
+
+    Private Function Alle(Element As Control) As IEnumerable(Of Control)
+        Return {Element}.Concat(Element.Controls.Cast(Of Control).SelectMany(Function(K) Alle(K)))
     End Function
 
 End Module
