@@ -275,6 +275,24 @@ Module Bearbeiten
     End Function
 
     ''' <summary>
+    ''' The print dialog for Dokument with the page settings Seite: OK prints, and an error shows
+    ''' its message.
+    ''' </summary>
+    Public Sub Drucken(Dokument As Printing.PrintDocument, Seite As Printing.PageSettings)
+        Try
+            Dim Drucker As New PrintDialog
+            Dokument.DefaultPageSettings = Seite
+            Drucker.Document = Dokument
+            If Drucker.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                Dokument.PrinterSettings = Drucker.PrinterSettings
+                Dokument.Print()
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Printer Error")
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' With an impact matrix the analysis menus are on and mnuZufall is off (the structure editor
     ''' closed with a matrix, the matrix editor's Accept).
     ''' </summary>

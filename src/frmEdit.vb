@@ -144,17 +144,7 @@ Friend Class frmEdit
     End Sub
 
     Private Sub cmdDruck_Click(sender As Object, e As EventArgs) Handles cmdDruck.Click
-        Try
-            Dim Drucker As New PrintDialog
-            DruckDokument.DefaultPageSettings = DruckseitenSettings
-            Drucker.Document = DruckDokument
-            If Drucker.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                DruckDokument.PrinterSettings = Drucker.PrinterSettings
-                DruckDokument.Print()
-            End If
-        Catch ex As Exception
-            MessageBox.Show(ex.Message, "Printer Error")
-        End Try
+        Drucken(DruckDokument, DruckseitenSettings)
     End Sub
 
     Private Sub DruckDokument_PrintPage(sender As Object, e As PrintPageEventArgs) Handles DruckDokument.PrintPage

@@ -51,25 +51,10 @@ Friend Class frmTxtAusgabe
 
     Private Sub cmdDruck_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDruck.Click
 
-        Try
-            Dim Drucker As New PrintDialog
-            DruckDokument.DefaultPageSettings = DruckseitenSettings
-            ' Taken before the dialog opens, so the pages show the box text as it is at this
-            ' moment.
-            DruckString = txtAusgabe.Text
-
-            Drucker.Document = DruckDokument
-
-            Dim Auswahl As DialogResult = Drucker.ShowDialog()
-
-            If Auswahl = System.Windows.Forms.DialogResult.OK Then
-                DruckDokument.PrinterSettings = Drucker.PrinterSettings
-                DruckDokument.Print()
-            End If
-
-        Catch ex As Exception
-            MessageBox.Show(ex.Message, "Printer Error")
-        End Try
+        ' Taken before the dialog opens, so the pages show the box text as it is at this
+        ' moment.
+        DruckString = txtAusgabe.Text
+        Drucken(DruckDokument, DruckseitenSettings)
 
     End Sub
 
