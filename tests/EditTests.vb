@@ -115,9 +115,9 @@ Public Class EditTests
         For D = 1 To 2
             Struktur.grdDzl.CurrentCell = Struktur.grdDzl(1, D)
             Struktur.cmdNeu.PerformClick()
-            Assert.True(StrukturTests.Tippe(Struktur.grdDzl, D, 0, "AB".Substring(D - 1, 1)))
+            Assert.True(Tippe(Struktur.grdDzl, D, 0, "AB".Substring(D - 1, 1)))
             For Z = 1 To 2
-                Assert.True(StrukturTests.Tippe(Struktur.grdDzl, D, Z, "AB".Substring(D - 1, 1) & Z))
+                Assert.True(Tippe(Struktur.grdDzl, D, Z, "AB".Substring(D - 1, 1) & Z))
             Next
         Next
         Struktur.cmdEnde.PerformClick()

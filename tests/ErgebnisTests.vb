@@ -94,7 +94,7 @@ Public Class ErgebnisTests
         Dim Filter = Global.ScenarioWizard.My.MyProject.Forms.frmZusbest
         Assert.True(Filter.grdZus.Width > Filter.grdZus.Columns(0).Width)
         ' Row 1 is Economy: Growth.
-        StrukturTests.Klicke(Filter.grdZus, 1, 1)
+        KlickeZelle(Filter.grdZus, 1, 1)
         Assert.True(SznZahl < 5)
         For S = 1 To SznZahl
             Assert.StartsWith(" 1", SznList(S))

@@ -85,6 +85,25 @@ Module Programm
         Return Texte
     End Function
 
+    ''' <summary>
+    ''' Types Wert into a cell as a user does: the edit opens only where the cell is not read-only.
+    ''' </summary>
+    Public Function Tippe(Gitter As DataGridView, Zeile As Integer, Spalte As Integer, Wert As String) As Boolean
+        Gitter.CurrentCell = Gitter(Spalte, Zeile)
+        If Not Gitter.BeginEdit(True) Then Return False
+        Gitter.EditingControl.Text = Wert
+        Gitter.EndEdit()
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Clicks a cell as a user does: it becomes the current cell and raises CellClick.
+    ''' </summary>
+    Public Sub KlickeZelle(Gitter As DataGridView, Zeile As Integer, Spalte As Integer)
+        Gitter.CurrentCell = Gitter(Spalte, Zeile)
+        GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Gitter, {New DataGridViewCellEventArgs(Spalte, Zeile)})
+    End Sub
+
     Private Function Alle(Element As Control) As IEnumerable(Of Control)
         Return {Element}.Concat(Element.Controls.Cast(Of Control).SelectMany(Function(K) Alle(K)))
     End Function

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 Public Class StrukturTests
 
     Private ReadOnly Property Struktur As frmDzlEdit
@@ -7,25 +5,6 @@ Public Class StrukturTests
             Return Global.ScenarioWizard.My.MyProject.Forms.frmDzlEdit
         End Get
     End Property
-
-    ''' <summary>
-    ''' Types Wert into a cell as a user does: the edit opens only where the cell is not read-only.
-    ''' </summary>
-    Friend Shared Function Tippe(Gitter As DataGridView, Zeile As Integer, Spalte As Integer, Wert As String) As Boolean
-        Gitter.CurrentCell = Gitter(Spalte, Zeile)
-        If Not Gitter.BeginEdit(True) Then Return False
-        Gitter.EditingControl.Text = Wert
-        Gitter.EndEdit()
-        Return True
-    End Function
-
-    ''' <summary>
-    ''' Clicks a cell as a user does: it becomes the current cell and raises CellClick.
-    ''' </summary>
-    Friend Shared Sub Klicke(Gitter As DataGridView, Zeile As Integer, Spalte As Integer)
-        Gitter.CurrentCell = Gitter(Spalte, Zeile)
-        GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Gitter, {New DataGridViewCellEventArgs(Spalte, Zeile)})
-    End Sub
 
     <Fact>
     Public Sub EingefuegterDeskriptorKannBenanntWerden()
@@ -110,7 +89,7 @@ Public Class StrukturTests
         FilterContext = 1
         Haupt.mnuZusBest.PerformClick()
         Dim Erzwingen = Global.ScenarioWizard.My.MyProject.Forms.frmZusbest
-        Klicke(Erzwingen.grdZus, 1, 1)
+        KlickeZelle(Erzwingen.grdZus, 1, 1)
         Assert.Equal(1, ZWahl(1))
         Haupt.mnuCiStatAtt.PerformClick()
         Assert.Equal(1, SznZahl)
