@@ -32,8 +32,8 @@ Partial Module Auswertung
         For D = 1 To DesZahl
             H(D) = True
             For K1 = 1 To DesZahl
-                For K2 = 1 To ZusZahl(D)
-                    For N2 = 1 To ZusZahl(K1)
+                For K2 = 1 To ZusZahl(K1)
+                    For N2 = 1 To ZusZahl(D)
                         If CIM(K1, K2, D, N2) <> 0 Then H(D) = False
                     Next N2
                 Next K2
