@@ -116,8 +116,8 @@ Partial Module Auswertung
                             If OptAus3 Then s = s & ZusName(sz, ZWahl(sz)) & "</td></tr>"
                         End If
                     Next
-                    s = s & "</table><br>"
                 End If
+                s = s & "</table><br>"
             End If
 
             ' evtl axiomatische Selektion:
