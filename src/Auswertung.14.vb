@@ -218,7 +218,7 @@ Partial Module Auswertung
                         t = t + "Für den Deskriptor '" + AlsHtmlText(DesName(d)) + "' sind unter den Bedingungen des Szenarios folgende Überlegungen relevant:<br><br>"
                         For h = 1 To DesZahl
                             Einfluss = False
-                            For i = 1 To ZusZahl(h)
+                            For i = 1 To ZusZahl(d)
                                 ' A descriptor's explanation is shown only if its chosen variant
                                 ' has a non-zero impact on at least one variant of d. Texte(h, d)
                                 ' holds the text on the influence of h on d.
@@ -453,7 +453,7 @@ Partial Module Auswertung
                     t = t + "Für den Deskriptor '" + AlsHtmlText(DesName(Index(hh))) + "' sind unter den Bedingungen des Szenarios folgende Überlegungen relevant:<br><br>"
                     For h = 1 To DesZahl
                         Einfluss = False
-                        For i = 1 To ZusZahl(h)
+                        For i = 1 To ZusZahl(Index(hh))
                             If CIM(h, Wahl(h), Index(hh), i) <> 0 Then
                                 Einfluss = True
                             End If
@@ -755,7 +755,7 @@ Partial Module Auswertung
                     If Cross(h) = 0 And (ZWahl(Rang(h)) = 0 Or Not ForceFlag) And ZusZahl(Rang(h)) > 1 And Not CrossDa(Rang(h)) Then
                         w = w + 1
                         t = t + "'" + AlsHtmlText(DesName(Rang(h))) + "'"
-                        If w = zz - 2 Then
+                        If w < zz - 1 Then
                             t = t + ", "
                         End If
                         If w = zz - 1 Then
