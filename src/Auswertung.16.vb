@@ -246,7 +246,7 @@ Partial Module Auswertung
                         Text = Text & X_Report(21) & HtmlText_es(DesName(N)) & X_Report(22) & "<br><br>"
                         For K = 1 To DesZahl
                             loop1 = False
-                            For ii = 1 To ZusZahl(K)
+                            For ii = 1 To ZusZahl(N)
                                 ' A justification is listed only for factors whose chosen variant
                                 ' has some nonzero entry on a variant of N.
                                 If CIM(K, Wahl(K), N, ii) <> 0 Then loop1 = True
@@ -458,7 +458,7 @@ Partial Module Auswertung
                     End If
                     Text = Text & ("<br>")
                 End If
-            Else
+            ElseIf ZusZahl(N) > 1 And (ZWahl(N) = 0 Or Not ForceFlag) Then
                 ' forcierte
                 k1 = k1 + 1
                 Text = Text & "<br><b>" & X_Report(5) & " '" & HtmlText_es(DesName(Name_Prio(k1))) & "'</b><br>"
@@ -472,7 +472,7 @@ Partial Module Auswertung
                     Text = Text & X_Report(21) & HtmlText_es(DesName(Name_Prio(k1))) & X_Report(22) & "<br><br>"
                     For K = 1 To DesZahl
                         loop1 = False
-                        For ii = 1 To ZusZahl(K)
+                        For ii = 1 To ZusZahl(Name_Prio(k1))
                             If CIM(K, Wahl(K), Name_Prio(k1), ii) <> 0 Then loop1 = True
                         Next ii
                         If Texte(K, N) = "" Then
@@ -730,12 +730,12 @@ Partial Module Auswertung
                 Text = Text & X_Report(88)
                 i = 0
                 For N = 1 To DesZahl
-                    If Akt_Prio(N) = 0 And (ZWahl(Sort_Prio(N)) = 0 Or Not ForceFlag) And Not Opt1(Sort_Prio(N)) Then
+                    If Akt_Prio(N) = 0 And (ZWahl(Sort_Prio(N)) = 0 Or Not ForceFlag) And ZusZahl(Sort_Prio(N)) > 1 And Not Opt1(Sort_Prio(N)) Then
                         i = i + 1
                         Text = Text & "'" & HtmlText_es(DesName(Sort_Prio(N))) & "'"
-                        ' Same joining rule for h tied factors. Only the first item of three gets
-                        ' a comma, and X_Report(12) precedes the last.
-                        If i = h - 2 Then Text = Text & ", "
+                        ' Same joining rule for h tied factors: commas, and X_Report(12) before
+                        ' the last.
+                        If i < h - 1 Then Text = Text & ", "
                         If i = h - 1 Then Text = Text & X_Report(12)
                     End If
                 Next N
