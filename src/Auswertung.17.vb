@@ -314,7 +314,7 @@ Partial Module Auswertung
             X = X & "<td style='border-right:solid windowtext 1.25pt'>&nbsp;</td><td>&nbsp;</td>"
         End If
         If S < 4 Then
-            X = X & "<td>&nbsp;</td>"
+            X = X & "<td>&nbsp;</td><td>&nbsp;</td>"
         Else
             If B_Diag(4) > 0 Then
                 If NumberFlag = 0 Or NumberFlag = 2 Then FZ = "+" & SZ(4)
