@@ -120,6 +120,7 @@ Partial Module Auswertung
 
         ' 5 percent headroom keeps the largest point inside the frame instead of on its edge.
         v_max = 1.05 * v_max
+        If v_max = 0 Then v_max = 1
         Height = frmGrafik.Height
         Width = frmGrafik.Height
         Xtop = 0.1 * Height
@@ -250,6 +251,8 @@ Partial Module Auswertung
         ' The form is only ever narrowed to the legend's right edge plus 25 pixels, never widened.
         h = Xtop + h + v + 25
         If frmGrafik.Width > h Then frmGrafik.Width = h
+        drawString.Dispose()
+        penBlack.Dispose()
 
     End Sub
 
@@ -268,6 +271,7 @@ Partial Module Auswertung
         Dim gi, gs As Single
         Dim bossi As Boolean
         Dim rcsum As Integer
+        Dim nz As Integer
 
         ReDim rcList(SznZahl, SznZahl)
 
@@ -302,13 +306,18 @@ Partial Module Auswertung
             ' Damit kleine aber feine Pinzipien nicht unterdrückt werden (oppression), kann man als Schätzer der Raumgewichte 1/gListe(s) benutzen.
             gList(s) = 1 / gi
             gs = gs + gList(s)
+            If gi = 0 Then nz = nz + 1
         Next s
 
         ' Anschließend sollte eine Normierung folgen, zum Beispiel
         For s = 1 To SznZahl
             ' Normalizes to per mille with rounding, e.g. raw weights 0.5, 0.25, 0.25 give 500,
             ' 250, 250; rounding can make the total differ slightly from 1000.
-            gList(s) = Int(1000 * gList(s) / gs + 0.5)
+            If nz > 0 Then
+                gList(s) = If(Double.IsInfinity(gList(s)), Int(1000 / nz + 0.5), 0)
+            Else
+                gList(s) = Int(1000 * gList(s) / gs + 0.5)
+            End If
         Next s
 
 
