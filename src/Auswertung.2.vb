@@ -12,11 +12,11 @@ Partial Module Auswertung
         Dim ArcheName() As String = {"", "Best case", "Paradise", "One-eyed king", "Worst case", "Nightmare", "Perfect storm", "Mediocrity", "Ambivalence", "Dark synergy",
         "Synergy", "Fortress", "Hope", "Jeopardy", "Outsider", "Exot", "Trend", "Free lunch", "Reckoning day", "Surprise", "Black swan", "Jackpot", "Deep change",
         "Change", "Continuity", "Partial continuity", "Bright prospects", "Prospects", "Desert", "Safe house", "Challenge", "Snake pit", "Pandemonium", "Performer",
-        "Failure", "Champion", "Pareto star", "Great expectations", "High stakes", "Golden opportunity", "Vision", "Dark vision", "Utopia", "Dystopia", "Black hole"}
+        "Failure", "Champion", "Pareto star", "Great expectations", "High stakes", "Golden opportunity", "Vision", "Dark vision", "Utopia", "Dystopia", "Black hole", "High Risks"}
         e = ArcheName.Length - 1
         ' ArcheNr is the 1-based slot in idx and ArcheTyp; each assigned archetype takes the next
         ' slot.
-        Dim idx(e) As Integer, ArcheTyp(e) As String
+        Dim idx(e + SznZahl + 2 * AssCount) As Integer, ArcheTyp(e + SznZahl + 2 * AssCount) As String
         ' SzenTab is rebuilt from SznList on every call, so edits to SznList are picked up here.
         ReDim SzenTab(SznZahl, DesZahl)
         For c = 1 To SznZahl
@@ -78,9 +78,9 @@ Partial Module Auswertung
             ReDim Preserve ArcheName(e + 2 * AssCount)
             For a = 1 To AssCount
                 e = e + 1
-                ArcheName(e) = "Perf. " & a & " "
+                ArcheName(e) = "Performer-" & a
                 e = e + 1
-                ArcheName(e) = "Perf. " & a & " "
+                ArcheName(e) = "Failure-" & a
             Next
         End If
         Dim LF(e) As String
@@ -95,7 +95,8 @@ Partial Module Auswertung
                     ' change" intact.
                     SznTitel(a) = SznTitel(a).Replace(LF(b), "")
                 Next
-                For b = 1 To e
+                ' Backwards, so "Performer-1" is removed before "Performer" could leave its "-1".
+                For b = e To 1 Step -1
                     SznTitel(a) = SznTitel(a).Replace(ArcheName(b), "")
                 Next
             End If
@@ -111,9 +112,9 @@ Partial Module Auswertung
         Next
         ' FirstAss is reused for other assessment types below. flagLowerAss keeps the ranking
         ' assessment for the Synergy, Jackpot and Trend checks.
-        If FirstAss <> 0 Then flagLowerAss = FirstAss
         ' With a single assessment of type 0, that assessment stands in as the ranking.
         If FirstAss = 0 AndAlso AssCount = 1 AndAlso AssType(1) = 0 Then FirstAss = 1
+        If FirstAss <> 0 Then flagLowerAss = FirstAss
         If FirstAss > 0 Then 'es existiert ein Ranking-Assessment
             'das erste ranked assessment wird als first assessment für die Analyse herangezogen
             IMax = -1000000 'Ermittlung best case
@@ -333,9 +334,9 @@ Partial Module Auswertung
             If SznTitel(j) = "" OrElse SznTitel(j).Contains(ArcheTyp(ArcheNr)) = False Then
                 SznTitel(j) += " "
                 SznTitel(j) += ArcheTyp(ArcheNr)
-            Else
-                ArcheIndex += "<span style='color:red'>Synergy</span><br>"
             End If
+        Else
+            ArcheIndex += "<span style='color:red'>Synergy</span><br>"
         End If
         FirstAss = 0
         For a = 1 To AssCount
@@ -444,9 +445,9 @@ Partial Module Auswertung
             If MaxEmpty > 0.6 * DesZahl Then ArcheTyp(ArcheNr) = "Exot"
             For c = 1 To SznZahl
                 If Empty(c) = MaxEmpty Then
-                    If SznTitel(j) = "" OrElse SznTitel(j).Contains(ArcheTyp(ArcheNr)) = False Then
-                        SznTitel(j) += " "
-                        SznTitel(j) += ArcheTyp(ArcheNr)
+                    If SznTitel(c) = "" OrElse SznTitel(c).Contains(ArcheTyp(ArcheNr)) = False Then
+                        SznTitel(c) += " "
+                        SznTitel(c) += ArcheTyp(ArcheNr)
                     End If
                 End If
             Next
