@@ -178,7 +178,7 @@ Partial Module Auswertung
                         "<table>" &
                         "<colgroup>" &
                         "<col>"
-                    For l = 1 To Variable.ZusZahl(k)
+                    For l = 1 To Variable.ZusZahl(n)
                         Report = Report & "<col width=25>"
                     Next l
                     Report = Report & "<col width=300>" &
@@ -493,7 +493,7 @@ Partial Module Auswertung
                                     "<table>" &
                                     "<colgroup>" &
                                     "<col>"
-                                For l = 1 To Variable.ZusZahl(k)
+                                For l = 1 To Variable.ZusZahl(n)
                                     Report = Report & "<col width=25>"
                                 Next l
                                 Report = Report & "<col width=300>" &
