@@ -29,8 +29,8 @@ Partial Module Auswertung
             fak1 = fak1 + Math.Log(Variable.ZusZahl(Lauf))
         Next
         ' 43.668 is ln(2^63), so this stops the run when the product of all state counts, computed
-        ' next into the Long Anzahl, would overflow. The check only applies when Solver is True.
-        If Variable.Solver = True And fak1 > 43.668 Then
+        ' next into the Long Anzahl, would overflow.
+        If fak1 > 43.668 Then
             frmProgress.Close()
             MsgBox(Variable.X_Overflow)
             Exit Sub
