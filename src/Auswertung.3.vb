@@ -134,7 +134,7 @@ Partial Module Auswertung
                     i = i - 1
                 Loop
 
-            Loop While i = 1 And L < 300
+            Loop While i = 1 And L < 200
 
             AttHinweisFlag = False
 
@@ -229,13 +229,13 @@ Partial Module Auswertung
                 Next i
 
 
-                BekAusAtt = BekAusAtt & "</table>"
-                BekAusAtt = BekAusAtt & "<br>"
             End If
+            BekAusAtt = BekAusAtt & "</table>"
+            BekAusAtt = BekAusAtt & "<br>"
 
         End If
 
-        If NormCounter = 1000 Then
+        If NormCounter = 10000 Then
             BekAusAtt = BekAusAtt & X_frmSAusgabe_Proto7 & "<br>"
             BekAusAtt = BekAusAtt & "<br>"
         End If
