@@ -30,7 +30,7 @@ Partial Module Auswertung
         Next
         ' ln(2^63) is about 43.668, so this check keeps the product of state counts below the Long
         ' range before Prod is formed.
-        If Solver = True And MaxLog > 43.668 Then
+        If MaxLog > 43.668 Then
             frmProgress.Close()
             MsgBox(X_Overflow)
             Exit Sub
@@ -303,26 +303,28 @@ Partial Module Auswertung
         Next
 
         frmAusgabe.Show()
+        Dim Ausgabe As String
         With frmAusgabe.webAusgabe
-        .DocumentText = frmMain.mnuEinflAna.Text & " " & CIMDateiName & ":<br>"
+        Ausgabe = frmMain.mnuEinflAna.Text & " " & CIMDateiName & ":<br>"
         If T = 1 Then
-            .DocumentText = .DocumentText & frmMain.mnuEinflAnaZusP.Text & "<br><br>"
+            Ausgabe = Ausgabe & frmMain.mnuEinflAnaZusP.Text & "<br><br>"
         Else
-            .DocumentText = .DocumentText & frmMain.mnuEinflAnaZusM.Text & "<br><br>"
+            Ausgabe = Ausgabe & frmMain.mnuEinflAnaZusM.Text & "<br><br>"
         End If
 
         For i = 1 To DesZahl
-                .DocumentText = .DocumentText & DesName(i) & "<br>"
+                Ausgabe = Ausgabe & DesName(i) & "<br>"
             ' A factor with one state cannot be forced to anything else, so it is shown as "-".
             If ZusZahl(i) > 1 Then
                 For j = 1 To ZusZahl(i)
-                        .DocumentText = .DocumentText & "   " & ZusName(i, j).PadRight(Anzahl) & ": " & Format$(Z(i, j), "000.0") & "<br>"
+                        Ausgabe = Ausgabe & "   " & ZusName(i, j).PadRight(Anzahl) & ": " & Format$(Z(i, j), "000.0") & "<br>"
                 Next j
             Else
-                    .DocumentText = .DocumentText & "   " & ZusName(i, 1).PadRight(Anzahl) & ": -<br>"
+                    Ausgabe = Ausgabe & "   " & ZusName(i, 1).PadRight(Anzahl) & ": -<br>"
             End If
-                .DocumentText = .DocumentText & "   <br>"
+                Ausgabe = Ausgabe & "   <br>"
         Next i
+        .DocumentText = Ausgabe
         End With
 
         ' Chart values run state by state with a zero gap between factors. For 2 and 3 states this
