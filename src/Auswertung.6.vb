@@ -235,12 +235,14 @@ Partial Module Auswertung
 
                 ' Setzen des Korr-Flags
                 For k = 1 To Variable.EnsZahl
+                    KorrFlag(Variable.SznZahl, k) = False
                     If Variable.KonFlag = True And FreigabeFlag(k) = True Then KorrFlag(Variable.SznZahl, k) = True
                     If Variable.KonFlag = False And ens(k) >= -Variable.Imax Then KorrFlag(Variable.SznZahl, k) = True
                 Next k
 
                 ' Suchen der Ensembles mit größtem COI-Index = kleinste Zahl
                 mem = Kmax
+                v = 1
                 For k = 1 To Variable.EnsZahl
                     If ens(k) < mem And ens(k) >= -Variable.Imax Then
                         v = k
@@ -252,6 +254,7 @@ Partial Module Auswertung
                 Variable.E(Variable.SznZahl) = v
 
                 ' bestimmen der anderen Ensembles mit Kosten [ens(v)]
+                SznGroup(Variable.SznZahl) = ""
                 For k = 1 To Variable.EnsZahl
                     ' Lists every ensemble sharing that margin, appended as space-prefixed
                     ' numbers.
