@@ -588,8 +588,8 @@ Partial Module Auswertung
         ' BreiteBalken gives each of the YWert(0) slots 1.2 bar widths, so all slots span 0.86 of
         ' the width. Example: width 1000 and 20 slots give 860 / 24 ≈ 35 px.
         y1 = 0.05 * b_skal + Offset
-        x2 = 0.87 * y_werte + versatz
-        y2 = 0.7 * b_skal + Offset
+        x2 = 0.87 * y_werte
+        y2 = 0.7 * b_skal
         busraum.DrawRectangle(busstift, x1, y1, x2, y2)
 
         'Größtem Mittelwert suchen
@@ -611,6 +611,8 @@ Partial Module Auswertung
         ' They are equal only when every value is 0; leaving here avoids dividing by mittelwert -
         ' mw1 = 0 below.
         If mw1 = mittelwert Then
+            busstift.Dispose()
+            busraum.Dispose()
             Exit Sub
         End If
 
@@ -743,6 +745,9 @@ Partial Module Auswertung
             Next counter_m
             break_p = break_p + 1
         Next buszahlp
+
+        busstift.Dispose()
+        busraum.Dispose()
 
     End Sub
 
