@@ -364,8 +364,8 @@ Partial Module Auswertung
                         If SelDesMat(k, SelDesOrd(n, k)) < SelDiv Then SelDiv = SelDesMat(k, SelDesOrd(n, k))
                     Next k
                     ' The scenario picked is the one whose rarest state is the most widely shared.
-                    ' On ties the lower index wins, which means the higher KO.
-                    If SelDiv > KOTemp Then
+                    ' On ties the higher index wins, which means the lower KO.
+                    If SelDiv >= KOTemp Then
                         KOTemp = SelDiv
                         SelEntry = n
                     End If
