@@ -219,7 +219,7 @@ Partial Module Auswertung
 
                 ' Then compute the cumulative distance for each maximally different object
                 ' And select the one that maximizes the cumulative distance from subset
-                MaxCumDis = 0
+                MaxCumDis = -1
                 For j = 1 To SznZahl '  currentC1 = 1 current.size
                     MinDis = 1000
                     For k = 1 To i - 1
@@ -294,7 +294,7 @@ Partial Module Auswertung
 
                     ' Then compute the cumulative distance for each maximally different object
                     ' And select the one that maximizes the cumulative distance from subset
-                    MaxCumDis = 0
+                    MaxCumDis = -1
                     For j = 1 To SznZahl '  currentC1 = 1 current.size
                         MinDis = 1000
                         For k = 1 To i - 1
