@@ -1926,6 +1926,7 @@ Module Bearbeiten
         OptDesTyp1 = True
         OptDesTyp2 = False
         OptDesTyp3 = False
+        OptDesTyp4 = False
         SznZahl = 0                 'macht sonst Schwierigkeiten
         EnsZahl = 0                 'macht Schwierigkeiten, wenn CI's nicht gleichzeitig gewählt werden
         Imax = 0                    'Anzahl Iterationsschritte
