@@ -1226,6 +1226,7 @@ Module Variable
         X_frmSAusgabe_LT = "Txt"
         X_frmSAusgabe_Ko = "Rp"
         X_frmSAusgabe_Speichern = "Save"
+        X_frmSAusgabe_Filter = "Filter"
         X_frmSAusgabe_Statistik = "Statistics"
         X_frmSAusgabe_Tableau = "Tableau"
         X_frmSAusgabe_Proto1 = "Consistent scenarios of CI matrix "
@@ -1566,6 +1567,9 @@ Module Variable
             .mnuCiEinzel.Text = "Balances de Cross-Impact"
             .mnuKonsStat.Text = "Estadística"
             .mnuEinflAna.Text = "Evaluación de la influencia"
+            .mnuEinflAnaDes.Text = "Descriptores"
+            .mnuEinflAnaZusP.Text = "Forzar atributos"
+            .mnuEinflAnaZusM.Text = "Excluir atributos"
             .mnuProfilAnaP.Text = "Perfil de influencia"
             .mnuProfilAna_Qual1.Text = "cualitativo (variantes forzadas)"
             .mnuProfilAna_Qual2.Text = "cualitativo (variantes suprimidas)"
@@ -2120,8 +2124,8 @@ Module Variable
         X_ImpDia2 = "DI"
         X_ImpDia3 = "Modificado"
         X_Macro = "Editor macro"
-        X_Info = " Acerca del programa ScenarioWizard" & vbLf & vbCr
-        X_Info_lblInfo1 = "ScenarioWizard 5.33"
+        X_Info = " Acerca del programa ScenarioWizard"
+        X_Info_lblInfo1 = "ScenarioWizard 5.33" & vbLf & vbCr
         X_Info_lblInfo2 = "Construyendo escenarios consistentes" & vbLf & vbCr & "utilizando el Análisis de Balance de Cross-Impact"
         X_Info_lblInfo3 = "Publicista:" & vbLf & vbCr & "Example Institute" & vbLf & vbCr & _
                           "www.institute.example" & vbLf & vbCr & _
