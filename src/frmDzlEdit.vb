@@ -365,12 +365,16 @@ Friend Class frmDzlEdit
                                 Next
                             End If
                             ' This turns the shifted "RRGGBB" string back into a colour, two hex
-                            ' digits per channel: "05C80A" gives r=5, g=200, b=10. Every variant
-                            ' in range needs a six-digit colour string here.
-                            r = Convert.ToInt16((Mid(ZusColor(iy, j), 1, 2)), 16)
-                            g = Convert.ToInt16((Mid(ZusColor(iy, j), 3, 2)), 16)
-                            b = Convert.ToInt16((Mid(ZusColor(iy, j), 5, 2)), 16)
-                            grdDzl.Item(j, iy).Style.BackColor = System.Drawing.Color.FromArgb(r, g, b)
+                            ' digits per channel: "05C80A" gives r=5, g=200, b=10. A variant
+                            ' without a colour string is shown white.
+                            If ZusColor(iy, j) <> "" Then
+                                r = Convert.ToInt16((Mid(ZusColor(iy, j), 1, 2)), 16)
+                                g = Convert.ToInt16((Mid(ZusColor(iy, j), 3, 2)), 16)
+                                b = Convert.ToInt16((Mid(ZusColor(iy, j), 5, 2)), 16)
+                                grdDzl.Item(j, iy).Style.BackColor = System.Drawing.Color.FromArgb(r, g, b)
+                            Else
+                                grdDzl.Item(j, iy).Style.BackColor = System.Drawing.Color.White
+                            End If
 
                         Else
                             ZusName(iy, j) = "" : ZusNameK(iy, j) = "" : ZusColor(iy, j) = ""
@@ -441,8 +445,8 @@ Friend Class frmDzlEdit
                     DesNameK(i) = DesNameK(i + 1)
                     .CurrentCell.Value = DesName(i)
                     ZusZahl(i) = ZusZahl(i + 1)
-                    ' Variant names, colours and ZusAss shift only for free variants. The other
-                    ' types get their variants reset on closing.
+                    ' Variant names shift only for free variants. The other types get their
+                    ' variants reset on closing, but their colours and ZusAss shift too.
                     If OptDesTyp1 = True Then
                         For j = 1 To ZusZahlM
                             ZusName(i, j) = ZusName(i + 1, j)
@@ -457,6 +461,15 @@ Friend Class frmDzlEdit
                                 .CurrentCell.ReadOnly = False
                             End If
                             ZusNameK(i, j) = ZusNameK(i + 1, j)
+                            If FlagIndex Then
+                                For k = 1 To AssCount
+                                    ZusAss(k, i, j) = ZusAss(k, i + 1, j)
+                                Next
+                            End If
+                        Next j
+                    Else
+                        For j = 1 To ZusZahlM
+                            ZusColor(i, j) = ZusColor(i + 1, j)
                             If FlagIndex Then
                                 For k = 1 To AssCount
                                     ZusAss(k, i, j) = ZusAss(k, i + 1, j)
@@ -547,11 +560,11 @@ Friend Class frmDzlEdit
                 For j = 1 To DesZahl
                     Texte(j, DesZahl) = ""
                 Next j
-                ' EssayFlag and the comments menu are recomputed from the comments left in rows 1
+                ' EssayFlag and the comments menu are recomputed from the comments left in rows 0
                 ' to DesZahl.
                 EssayFlag = False
                 frmMain.mnuKommentareZeigen.Enabled = False
-                For k = 1 To DesZahl
+                For k = 0 To DesZahl
                     For j = 0 To DesZahl
                         If Texte(k, j) <> "" Then
                             EssayFlag = True
@@ -632,13 +645,13 @@ Friend Class frmDzlEdit
                             Next k
                         Next j
                     Next i
-                    For i = 1 To DesZahl
-                        txt = Texte(i, lj) : Texte(i, lj) = Texte(i, lj + 1) : Texte(i, lj + 1) = txt
-                    Next i
-                    For i = 1 To AssCount
-                        txt = AssTexte(lj, i) : AssTexte(lj, i) = AssTexte(lj + 1, i) : AssTexte(lj + 1, i) = txt
-                    Next i
                 End If
+                For i = 1 To DesZahl
+                    txt = Texte(i, lj) : Texte(i, lj) = Texte(i, lj + 1) : Texte(i, lj + 1) = txt
+                Next i
+                For i = 1 To AssCount
+                    txt = AssTexte(lj, i) : AssTexte(lj, i) = AssTexte(lj + 1, i) : AssTexte(lj + 1, i) = txt
+                Next i
                 ' Grid columns 0 to 9 hold the name plus up to 9 variants. Values and lock state
                 ' swap together.
                 For i = 0 To 9
@@ -654,6 +667,8 @@ Friend Class frmDzlEdit
                 For i = 1 To 9
                     If i > ZusZahl(lj + 1) Then
                         grdDzl(i, lj + 1).Style.BackColor = System.Drawing.Color.DarkGray
+                    ElseIf ZusColor(lj + 1, i) = "" Then
+                        grdDzl(i, lj + 1).Style.BackColor = System.Drawing.Color.White
                     Else
                         r = Convert.ToInt16((Mid(ZusColor(lj + 1, i), 1, 2)), 16)
                         g = Convert.ToInt16((Mid(ZusColor(lj + 1, i), 3, 2)), 16)
@@ -662,6 +677,8 @@ Friend Class frmDzlEdit
                     End If
                     If i > ZusZahl(lj) Then
                         grdDzl(i, lj).Style.BackColor = System.Drawing.Color.DarkGray
+                    ElseIf ZusColor(lj, i) = "" Then
+                        grdDzl(i, lj).Style.BackColor = System.Drawing.Color.White
                     Else
                         r = Convert.ToInt16((Mid(ZusColor(lj, i), 1, 2)), 16)
                         g = Convert.ToInt16((Mid(ZusColor(lj, i), 3, 2)), 16)
@@ -733,13 +750,13 @@ Friend Class frmDzlEdit
                             Next k
                         Next j
                     Next i
-                    For i = 1 To DesZahl
-                        txt = Texte(i, lj) : Texte(i, lj) = Texte(i, lj - 1) : Texte(i, lj - 1) = txt
-                    Next i
-                    For i = 1 To AssCount
-                        txt = AssTexte(lj, i) : AssTexte(lj, i) = AssTexte(lj - 1, i) : AssTexte(lj - 1, i) = txt
-                    Next i
                 End If
+                For i = 1 To DesZahl
+                    txt = Texte(i, lj) : Texte(i, lj) = Texte(i, lj - 1) : Texte(i, lj - 1) = txt
+                Next i
+                For i = 1 To AssCount
+                    txt = AssTexte(lj, i) : AssTexte(lj, i) = AssTexte(lj - 1, i) : AssTexte(lj - 1, i) = txt
+                Next i
                 For i = 0 To 9
                     txt = grdDzl(i, lj).Value
                     ReadOnlyAlt = grdDzl(i, lj).ReadOnly
@@ -751,6 +768,8 @@ Friend Class frmDzlEdit
                 For i = 1 To 9
                     If i > ZusZahl(lj - 1) Then
                         grdDzl(i, lj - 1).Style.BackColor = System.Drawing.Color.DarkGray
+                    ElseIf ZusColor(lj - 1, i) = "" Then
+                        grdDzl(i, lj - 1).Style.BackColor = System.Drawing.Color.White
                     Else
                         r = Convert.ToInt16((Mid(ZusColor(lj - 1, i), 1, 2)), 16)
                         g = Convert.ToInt16((Mid(ZusColor(lj - 1, i), 3, 2)), 16)
@@ -759,6 +778,8 @@ Friend Class frmDzlEdit
                     End If
                     If i > ZusZahl(lj) Then
                         grdDzl(i, lj).Style.BackColor = System.Drawing.Color.DarkGray
+                    ElseIf ZusColor(lj, i) = "" Then
+                        grdDzl(i, lj).Style.BackColor = System.Drawing.Color.White
                     Else
                         r = Convert.ToInt16((Mid(ZusColor(lj, i), 1, 2)), 16)
                         g = Convert.ToInt16((Mid(ZusColor(lj, i), 3, 2)), 16)
@@ -954,8 +975,8 @@ Friend Class frmDzlEdit
         If e.Button = Windows.Forms.MouseButtons.Right Then
             ' frmTexte is closed first, so it opens fresh for the new target.
             frmTexte.Close()
-            CellIndex = grdDzl.CurrentCell.RowIndex
-            If CellIndex > DesZahl Then Exit Sub
+            CellIndex = grdDzl.HitTest(e.X, e.Y).RowIndex
+            If CellIndex < 0 Or CellIndex > DesZahl Then Exit Sub
             ' The target is set in the globals before the editor is shown.
             DesS = 0
             DesZ = CellIndex
@@ -979,7 +1000,7 @@ Friend Class frmDzlEdit
         Colors(2) = RGB(255, 255, 175)
         Colors(3) = RGB(255, 170, 170)
         ColorDialog1.CustomColors = Colors
-        ColorDialog1.ShowDialog()
+        If ColorDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         ' ColorSelect is used by later double-clicks on variant cells.
         ColorSelect = ColorDialog1.Color
         lblColor.BackColor = ColorSelect
