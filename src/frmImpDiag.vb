@@ -172,6 +172,7 @@ Public Class frmImpDiag
             ' font.
             CalcFont()
 
+            If HGrafik IsNot Nothing Then HGrafik.Dispose()
             HGrafik = Me.CreateGraphics
             HGrafik.Clear(Color.White)
 
@@ -181,6 +182,7 @@ Public Class frmImpDiag
             ' Me.Height includes the title bar and borders while drawing uses client coordinates,
             ' hence the caption-height correction.
             Ycmd = Me.Height - 1.7 * SystemInformation.CaptionHeight - 25
+            If TFont IsNot Nothing Then TFont.Dispose()
             TFont = New System.Drawing.Font("Arial", 8, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
             Lcmd = HGrafik.MeasureString(X_frmSAusgabe_Speichern, TFont).Width
             TBrush = System.Drawing.Brushes.LightSteelBlue
@@ -1073,7 +1075,7 @@ Public Class frmImpDiag
                             Else
                                 TX = "S"
                             End If
-                            If XC(i) < M And i < DesZahl Then
+                            If XC(i) < N And i < DesZahl Then
                                 vj = Szn_local(i + 1)
                                 If CIM(i, vi, i + 1, vj) = 0 _
                                     And CIM(i + 1, vj, i, vi) = 0 Then _
@@ -1108,7 +1110,7 @@ Public Class frmImpDiag
                                 Else
                                     TX = "S"
                                 End If
-                                If XC(i) < M And i < DesZahl Then
+                                If XC(i) < N And i < DesZahl Then
                                     vj = Szn_local(i + 1)
                                     If CIM(i, vi, i + 1, vj) = 0 Or CIM(i + 1, vj, i, vi) = 0 Then _
                                         TX = "E"
@@ -1477,6 +1479,8 @@ Public Class frmImpDiag
         Nx = 0
         Ny = 1
         ' Boxes are painted after all edges, so they cover edge ends that reach inside them.
+        If TFont IsNot Nothing Then TFont.Dispose()
+        If BFont IsNot Nothing Then BFont.Dispose()
         TFont = New System.Drawing.Font("Arial", F, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
         BFont = New System.Drawing.Font("Arial", F, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
 
@@ -1540,7 +1544,7 @@ Public Class frmImpDiag
                     Else
                         w = g.MeasureString(ZX, BFont).Width
                         g.DrawString(ZX, BFont, TBrush, X - 0.5 * w, Y - 0.4 * DY)
-                        w = g.MeasureString(Name.Substring(q + 1), BFont).Width
+                        w = g.MeasureString(Name.Substring(q), BFont).Width
                         g.DrawString(Name.Substring(q), BFont, TBrush, X - 0.5 * w, Y - 0.25 * DY)
                     End If
                 Else
@@ -1772,6 +1776,7 @@ Public Class frmImpDiag
         End If
 
         'Legende Farbe
+        If TFont IsNot Nothing Then TFont.Dispose()
         TFont = New System.Drawing.Font("Arial", F + 1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
 
         ' Up to a CMax of 6, every value from -CMax to CMax gets a legend row. Above that only ±1,
@@ -1908,11 +1913,15 @@ Public Class frmImpDiag
             F = F2
             BMP.Save(frmMain.dlgFileSave.FileName, System.Drawing.Imaging.ImageFormat.Png)
         End If
+        g.Dispose()
+        BMP.Dispose()
 
     End Sub
 
     Private Sub CalcFont()
 
+        If TFont IsNot Nothing Then TFont.Dispose()
+        If BFont IsNot Nothing Then BFont.Dispose()
         TFont = New System.Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
         BFont = New System.Drawing.Font("Arial", 10, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
 
@@ -1970,7 +1979,7 @@ Public Class frmImpDiag
             B(8 + seg) = New System.Drawing.PointF(CSng(X + DX / 2 - DR + DR * Math.Cos(Math.PI * seg / 12)), CSng(Y + DY / 2 - DR + DR * Math.Sin(Math.PI * seg / 12)))
         Next seg
 
-        B(14) = New System.Drawing.PointF(CSng(X - DX / 2 + DR), CSng(Y + DY / 2))
+        B(14) = New System.Drawing.PointF(CSng(X + DX / 2 - DR), CSng(Y + DY / 2))
         B(15) = New System.Drawing.PointF(CSng(X - DX / 2 + DR), CSng(Y + DY / 2))
 
         For seg = 1 To 5
@@ -2247,7 +2256,7 @@ Public Class frmImpDiag
         frmMain.dlgFileSave.Filter = "(*.png)|*.png"
         frmMain.dlgFileSave.FilterIndex = 1
         frmMain.dlgFileSave.Title = "Save impact diagram"
-        frmMain.dlgFileSave.ShowDialog()
+        If frmMain.dlgFileSave.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
         ' Rendering runs after the dialog closes and writes to dlgFileSave.FileName.
         Call ImpactDiagramm(2)
