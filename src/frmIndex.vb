@@ -199,7 +199,9 @@ Public Class frmIndex
         For m = 0 To 2 * AssCount - 1
             WidthTotal = WidthTotal + grdZus.Columns(m).Width
         Next
-        Resolution = Me.CreateGraphics().DpiX
+        Using gr As Graphics = Me.CreateGraphics()
+            Resolution = gr.DpiX
+        End Using
         ' Width is reduced by 20 below 120 dpi and by 10 from 120 to 143 dpi. Example: at 96 dpi,
         ' columns totalling 400 give 35 + 400 - 20 = 415.
         If Resolution < 144 Then WidthTotal = WidthTotal - 10
@@ -414,7 +416,11 @@ Public Class frmIndex
                     ' Rows are walked in the same order ExecLoad fills them: one group row, then
                     ' that group's factor rows. Column i's value sits in grid column 2*i-1. Any
                     ' change to the grid layout must change this walk too.
-                    ZusAss(i, j, k) = grdZus(2 * i - 1, m).Value
+                    If grdZus(2 * i - 1, m).Value Is Nothing OrElse IsDBNull(grdZus(2 * i - 1, m).Value) Then
+                        ZusAss(i, j, k) = 0
+                    Else
+                        ZusAss(i, j, k) = grdZus(2 * i - 1, m).Value
+                    End If
                     If ZusAss(i, j, k) <> 0 Then FlagIndex = True
                 Next
             Next
@@ -431,6 +437,19 @@ Public Class frmIndex
         Dim k As Integer
         Dim flg As Boolean
 
+        ' Only predefined types (1 to 5) must be unique. Any number of columns may be custom.
+        ' The selected types are checked before any type or name is changed.
+        flg = True
+        For i = 1 To AssCount - 1
+            For j = i + 1 To AssCount
+                If DropBox(i).SelectedIndex = DropBox(j).SelectedIndex And DropBox(i).SelectedIndex > 0 Then flg = False
+            Next
+        Next
+        If Not flg Then
+            MsgBox("No predefined indicator type may be used more than once.")
+            Exit Sub
+        End If
+
         For i = 1 To AssCount
             k = AssType(i)
             AssType(i) = DropBox(i).SelectedIndex
@@ -446,21 +465,8 @@ Public Class frmIndex
             End If
         Next
 
-        flg = True
-
-        ' Only predefined types (1 to 5) must be unique. Any number of columns may be custom.
-        For i = 1 To AssCount - 1
-            For j = i + 1 To AssCount
-                If AssType(i) = AssType(j) And AssType(i) > 0 Then flg = False
-            Next
-        Next
-
-        If flg Then
-            ExecLoad()
-            Adjust()
-        Else
-            MsgBox("No predefined indicator type may be used more than once.")
-        End If
+        ExecLoad()
+        Adjust()
 
     End Sub
 
