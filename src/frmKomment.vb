@@ -63,7 +63,7 @@ Public Class frmKomment
         Dim output_file As Integer
 
         ' Bericht speichern
-        If Me.Text = X_frmSchritt_Komm Or frmSchritt.Visible = True Or Me.Text = X_Dist_2 Or Me.Text = X_ScenJust Then
+        If (Me.Text = X_frmSchritt_Komm Or frmSchritt.Visible = True Or Me.Text = X_Dist_2 Or Me.Text = X_ScenJust) And Me.Text <> X_WorkBook_16 Then
             dlgFileSave.FileName = ""
             dlgFileSave.Filter = "htm-Files|*.htm"
             dlgFileSave.FilterIndex = 1
