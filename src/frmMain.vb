@@ -44,7 +44,7 @@ Friend Class frmMain
         dlgFileOpen.Filter = CIMFilter
         dlgFileOpen.FilterIndex = 1
         dlgFileOpen.Title = CIMTitelL
-        dlgFileOpen.ShowDialog()
+        If dlgFileOpen.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         CIMLaden(dlgFileOpen.FileName)
         If CIMFlag = True Then
             ' Loading a matrix discards any ensemble: ReDim without Preserve shrinks CIE, and
@@ -107,7 +107,7 @@ Err_Handler_ClL:
         dlgFileOpen.Filter = DZLFilter
         dlgFileOpen.FilterIndex = 1
         dlgFileOpen.Title = DZLTitelL
-        dlgFileOpen.ShowDialog()
+        If dlgFileOpen.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         DzlLaden(dlgFileOpen.FileName)
         If DZLOpen Then
             If EnsZahl > 0 Then ReDim CIE(1, 1, 1, 1, 1)
@@ -465,7 +465,7 @@ Err_Handler_Cl:
                     DesNr% = CInt(Splits(0))
                     Sp% = CInt(Splits(1))
                     If CIMFlag = True Then
-                        If DesNr% > 0 And DesNr% <= DesZahl% And Sp% >= 0 And Sp% <= ZusZahl%(DesNr%) Then ZWahl%(DesNr%) = Sp%
+                        If DesNr% > 0 AndAlso DesNr% <= DesZahl% AndAlso Sp% >= 0 AndAlso Sp% <= ZusZahl%(DesNr%) Then ZWahl%(DesNr%) = Sp%
                         ForceFlag = True
                     End If
                 End If
@@ -636,17 +636,17 @@ Err_Handler_Cl:
                     Call SLMSpeichern(sOption)
                 End If
             Loop Until EOF(DateiNr%)
-            ' Attributes forced by forc apply only while the script runs and are cleared here.
-            If CIMFlag Then
-                For DesNr% = 1 To DesZahl%
-                    ZWahl%(DesNr%) = 0
-                Next DesNr%
-            End If
 ' Execution reaches this label in three cases: the script ends normally, an error is raised inside
 ' it, or /kill is given. The language fallback below therefore always runs. If the script has no
 ' "lang" line, Sprache is still 0 here, and the language dialog blocks, pumping events, until a
 ' choice is made.
 Err_Handler_Macro:
+        ' Attributes forced by forc apply only while the script runs and are cleared here.
+        If CIMFlag Then
+            For DesNr% = 1 To DesZahl%
+                ZWahl%(DesNr%) = 0
+            Next DesNr%
+        End If
         'querdatei - 1.0.4999.33535
         If Sprache% = 0 Then
             Call frmSprachwahl.Show()
@@ -1113,7 +1113,7 @@ Err_Handler_Imp:
         dlgFileOpen.Filter = SCWFilter
         dlgFileOpen.FilterIndex = 1
         dlgFileOpen.Title = SCWTitelL
-        dlgFileOpen.ShowDialog()
+        If dlgFileOpen.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         ' An empty name returns before the output window is closed or anything is loaded.
         If dlgFileOpen.FileName = "" Then Exit Sub
         If frmSAusgabe.Visible Then frmSAusgabe.Close()
