@@ -81,7 +81,10 @@ Friend Class frmZusbest
         grdZus.AutoResizeColumns()
         Breite = grdZus.Columns(0).Width + grdZus.Columns(1).Width + 35
 
-        Dim dpiX As Integer = CInt(Me.CreateGraphics().DpiX)
+        Dim dpiX As Integer
+        Using g As System.Drawing.Graphics = Me.CreateGraphics()
+            dpiX = CInt(g.DpiX)
+        End Using
         ' At 96 dpi both steps apply and the width shrinks by 20.
         If dpiX < 144 Then Breite = Breite - 10
         If dpiX < 120 Then Breite = Breite - 10
