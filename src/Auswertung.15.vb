@@ -181,7 +181,7 @@ Partial Module Auswertung
                         str = str & "Concering descriptor '" & HtmlText(DesName(i1)) & "' the following considerations are relevant:<br><br>"
                         For i2 = 1 To DesZahl
                             F4 = False
-                            For i3 = 1 To ZusZahl(i2)
+                            For i3 = 1 To ZusZahl(i1)
                                 ' An influencing descriptor is listed only if its selected variant
                                 ' has a nonzero impact on some variant of i1. A missing text is
                                 ' then shown as "n.a.".
@@ -376,7 +376,7 @@ Partial Module Auswertung
                     str = str & "Concering descriptor '" & HtmlText(DesName(IKL(p))) & "' the following considerations are relevant:<br><br>"
                     For i2 = 1 To DesZahl
                         F4 = False
-                        For i3 = 1 To ZusZahl(i2)
+                        For i3 = 1 To ZusZahl(IKL(p))
                             If CIM(i2, Wahl(i2), IKL(p), i3) <> 0 Then F4 = True
                         Next i3
                         If Texte(i2, i1) <> "" Then
