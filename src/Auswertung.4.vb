@@ -345,7 +345,7 @@ Partial Module Auswertung
         ' Lin is the natural log of the product of all alternative counts, so this bounds the
         ' number of scenarios before ZusProd multiplies it out. Example: counts 3, 4 and 2 give
         ' Lin = ln 24, about 3.18.
-        If Variable.Solver And Lin > 43.668 Then
+        If Lin > 43.668 Then
             frmProgress.Close()
             MsgBox(X_Overflow)
             Exit Sub
