@@ -62,6 +62,27 @@ Public Class AnalyseTests
     End Sub
 
     ''' <summary>
+    ''' Options > Evaluation options, no negative balance: only A3 acts on B, so B is checked and
+    ''' A3 with B2 (balance -2) is the one combination of the six left out.
+    ''' </summary>
+    <Fact>
+    Public Sub OhneNegativeBilanzZaehltJederZustandDerQuelle()
+        LadeProjekt({3, 2}, Sub()
+                                CIM(1, 3, 2, 1) = 2 : CIM(1, 3, 2, 2) = -2
+                            End Sub)
+        Try
+            Haupt.mnuOptAus.PerformClick()
+            Global.ScenarioWizard.My.MyProject.Forms.frmOptAus.opt2.Checked = True
+            Global.ScenarioWizard.My.MyProject.Forms.frmOptAus.cmdOK.PerformClick()
+            Haupt.mnuCiStatAtt.PerformClick()
+            Assert.Equal(5, SznZahl)
+            Assert.DoesNotContain(" 3 2", SznList.Take(SznZahl + 1))
+        Finally
+            KonFlag = False
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Statistics over all 24 combinations: 3 have inconsistency 0.
     ''' </summary>
     <Fact>

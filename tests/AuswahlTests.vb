@@ -20,6 +20,7 @@ Public Class AuswahlTests
         Assert.Contains(X_SelMan_Msg_1, Meldungen(Sub() Manager.cmdOK.PerformClick()))
         Assert.Equal(5, CInt(Val(Manager.txtNumber.Text)))
         Assert.Equal(5, SznZahl)
+        Assert.Equal(5, SznList.Skip(1).Take(5).Distinct().Count())
         Manager.optAus.Checked = True
         Manager.cmdOK.PerformClick()
         Assert.Equal(5, SznZahl)

@@ -48,6 +48,27 @@ Module Programm
         Starte({"lang en", "strt 0", "icmx 0", "wght 0", "scwl " & Beispiel}.Concat(Optionen).Concat({"run0"}).ToArray())
     End Sub
 
+    ''' <summary>
+    ''' A project of descriptors A, B, ... with the given numbers of states A1, A2, ...; Wirkungen
+    ''' fills the empty matrix before the start script's scwl loads the saved file.
+    ''' </summary>
+    Public Sub LadeProjekt(Zustaende() As Integer, Optional Wirkungen As Action = Nothing)
+        Starte()
+        ResetScW()
+        DesZahl = Zustaende.Length : ZusZahlM = Zustaende.Max()
+        For D = 1 To DesZahl
+            DesName(D) = ChrW(64 + D) : DesNameK(D) = DesName(D) : ZusZahl(D) = Zustaende(D - 1)
+            For Z = 1 To ZusZahl(D)
+                ZusName(D, Z) = DesName(D) & Z : ZusNameK(D, Z) = ZusName(D, Z)
+            Next
+        Next
+        ReDim CIM(DesZahl, ZusZahlM, DesZahl, ZusZahlM)
+        If Wirkungen IsNot Nothing Then Wirkungen()
+        Dim Datei As String = Path.GetTempFileName()
+        ScwSpeichern(Datei)
+        Starte("lang en", "strt 0", "icmx 0", "wght 0", "scwl " & Datei)
+    End Sub
+
     Public ReadOnly Property Ausgabe As frmSAusgabe
         Get
             Return Global.ScenarioWizard.My.MyProject.Forms.frmSAusgabe

@@ -47,6 +47,25 @@ Public Class StrukturTests
         Assert.Equal(-2, CIM(1, 3, 3, 1))
     End Sub
 
+    ''' <summary>
+    ''' A state appended after a deletion has no colour yet; deleting the state before it moves it
+    ''' up, shown white.
+    ''' </summary>
+    <Fact>
+    Public Sub AngehaengterZustandOhneFarbeRueckt()
+        LadeBeispiel()
+        Haupt.mnuDzlBearbeiten.PerformClick()
+        Struktur.grdDzl.CurrentCell = Struktur.grdDzl(1, 2)
+        Meldungen(Sub() Struktur.cmdCut.PerformClick())
+        Struktur.cmdNeu.PerformClick()
+        Assert.Equal("", ZusColor(2, 2))
+        Struktur.grdDzl.CurrentCell = Struktur.grdDzl(1, 2)
+        Meldungen(Sub() Struktur.cmdCut.PerformClick())
+        Assert.Equal(Color.White, Struktur.grdDzl(1, 2).Style.BackColor)
+        Struktur.cmdEnde.PerformClick()
+        Assert.Equal(1, ZusZahl(2))
+    End Sub
+
     <Fact>
     Public Sub StrukturAnzeigenNenntAlleZustaende()
         LadeBeispiel()
