@@ -445,12 +445,19 @@ Friend Class frmDzlEdit
                     DesNameK(i) = DesNameK(i + 1)
                     .CurrentCell.Value = DesName(i)
                     ZusZahl(i) = ZusZahl(i + 1)
-                    ' Variant names shift only for free variants. The other types get their
-                    ' variants reset on closing, but their colours and ZusAss shift too.
+                    ' Colours and ZusAss shift for every type. Variant names shift only for free
+                    ' variants; the other types get their variants reset on closing.
+                    For j = 1 To ZusZahlM
+                        ZusColor(i, j) = ZusColor(i + 1, j)
+                        If FlagIndex Then
+                            For k = 1 To AssCount
+                                ZusAss(k, i, j) = ZusAss(k, i + 1, j)
+                            Next
+                        End If
+                    Next j
                     If OptDesTyp1 = True Then
                         For j = 1 To ZusZahlM
                             ZusName(i, j) = ZusName(i + 1, j)
-                            ZusColor(i, j) = ZusColor(i + 1, j)
                             grdDzl.CurrentCell = grdDzl(j, i)
                             .CurrentCell.Value = ZusName(i, j)
                             grdDzl.Item(j, i).Style.BackColor = grdDzl.Item(j, i + 1).Style.BackColor
@@ -461,20 +468,6 @@ Friend Class frmDzlEdit
                                 .CurrentCell.ReadOnly = False
                             End If
                             ZusNameK(i, j) = ZusNameK(i + 1, j)
-                            If FlagIndex Then
-                                For k = 1 To AssCount
-                                    ZusAss(k, i, j) = ZusAss(k, i + 1, j)
-                                Next
-                            End If
-                        Next j
-                    Else
-                        For j = 1 To ZusZahlM
-                            ZusColor(i, j) = ZusColor(i + 1, j)
-                            If FlagIndex Then
-                                For k = 1 To AssCount
-                                    ZusAss(k, i, j) = ZusAss(k, i + 1, j)
-                                Next
-                            End If
                         Next j
                     End If
                 Next i
