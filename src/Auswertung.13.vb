@@ -6,7 +6,7 @@ Partial Module Auswertung
         Dim SHit(199) As Integer
         Dim SAkz(199) As Boolean
         Dim prgnum As Integer
-        Dim HF5, MFund As Boolean
+        Dim HF5 As Boolean
         Dim U, Z, SNr, D1, DsNr, ZsNr, Ds, Zus, NS, Schritt As Long
         Dim H4, PAkt, PPlus As Single
 
@@ -57,7 +57,6 @@ Partial Module Auswertung
 
             ' Pass Ds = 0 runs once unforced and fills RBar. It must come first because every
             ' forced pass subtracts RBar.
-            MFund = False
             For Ds = 0 To Variable.DesZahl
                 If Ds = 0 Then
                     Z = 1
@@ -181,7 +180,6 @@ Partial Module Auswertung
                             End If
                         End If
                     Next SNr
-                    If Variable.SznZahl > 0 Then MFund = True
 
                     If Ds = 0 And Variable.SznZahl = 0 Then
                         frmProgress.Close()
@@ -257,10 +255,6 @@ Partial Module Auswertung
             frmEdit.cmdAb.Visible = False
             frmEdit.cmdEnde.Visible = False
             frmEdit.cmdDruck.Visible = True
-            If Not MFund Then
-                frmSAusgabe.Close()
-                MsgBox(X_frmSAusgabe_Proto13a & Str(Variable.Imax) & X_frmSAusgabe_Proto13b)
-            End If
             Exit Sub
         End If
     End Sub
